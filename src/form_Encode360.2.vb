@@ -256,7 +256,7 @@ Partial Public Class form_Encode360
 
         ' Yes opens strPayPalURL with the shell's default handler. No only closes the box.
         If intSendPayPalQuestion = MsgBoxResult.Yes Then
-            System.Diagnostics.Process.Start(strPayPalURL)
+            System.Diagnostics.Process.Start("xdg-open", strPayPalURL)
         End If
     End Sub
 

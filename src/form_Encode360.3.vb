@@ -76,7 +76,7 @@ Partial Public Class form_Encode360
                          strAppTitle & "." & vbCrLf & "Do you want to download it now?", CType(MsgBoxStyle.Question + _
                          MsgBoxStyle.OkCancel, MsgBoxStyle), strAppTitle)
                 Case MsgBoxResult.Ok
-                    Process.Start(strWMEDownloadURL)
+                    Process.Start("xdg-open", strWMEDownloadURL)
                     Exit Select
                 Case MsgBoxResult.Cancel
                     ' Exit code 0 is returned even though a required component is absent.
@@ -97,7 +97,7 @@ Partial Public Class form_Encode360
                          "Do you want to download it now?", CType(MsgBoxStyle.Question + _
                          MsgBoxStyle.OkCancel, MsgBoxStyle), strAppTitle)
                 Case MsgBoxResult.Ok
-                    Process.Start(strFFMpegDownloadURL)
+                    Process.Start("xdg-open", strFFMpegDownloadURL)
                     Exit Select
                 Case MsgBoxResult.Cancel
                     Environment.Exit(0)
@@ -117,7 +117,7 @@ Partial Public Class form_Encode360
                          strAppTitle & "." & vbCrLf & "Do you want to download it now?", CType(MsgBoxStyle.Question + _
                          MsgBoxStyle.OkCancel, MsgBoxStyle), strAppTitle)
                 Case MsgBoxResult.Ok
-                    Process.Start(strFFDShowDownloadURL)
+                    Process.Start("xdg-open", strFFDShowDownloadURL)
                     Exit Select
                 Case MsgBoxResult.Cancel
                     Environment.Exit(0)

@@ -1,0 +1,97 @@
+Imports System.Threading
+Imports Encode360
+
+''' <summary>
+''' Runs each test on a UI thread of its own, against a registry store of the test run's, with the
+''' stand-in components registered and a recording xdg-open first on the PATH. Message boxes are
+''' answered with the button named in Answer, and their texts kept in Prompts.
+''' </summary>
+Module Harness
+    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "encode360-tests-" & Process.GetCurrentProcess().Id)
+    Public ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "..", "stubs"))
+    Public ReadOnly Opened As String = Path.Combine(Work, "opened.txt")
+    Public Answer As String = "OK"
+    Public Prompts As New List(Of String)
+    Private ready As Boolean
+
+    Private Sub Prepare()
+        If ready Then Return
+        ready = True
+        Directory.CreateDirectory(Path.Combine(Work, "bin"))
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Work, "registry"))
+        File.WriteAllText(Path.Combine(Work, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & Opened & "'" & vbLf)
+        Shell("chmod +x " & Path.Combine(Work, "bin", "xdg-open"), AppWinStyle.Hide, True)
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(Work, "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Register()
+    End Sub
+
+    Public Sub Register()
+        Process.Start(Path.Combine(Stubs, "register")).WaitForExit()
+    End Sub
+
+    ''' <summary>Runs body on a new STA thread that pumps messages, and rethrows what it threw.</summary>
+    Public Sub OnUi(ByVal body As Action)
+        Prepare()
+        Prompts.Clear()
+        Answer = "OK"
+        Dim failure As Exception = Nothing
+        Dim ui As New Thread(Sub()
+                                 Dim answering As New System.Windows.Forms.Timer With {.Interval = 200}
+                                 AddHandler answering.Tick, AddressOf AnswerMessageBoxes
+                                 answering.Start()
+                                 Try
+                                     body()
+                                 Catch ex As Exception
+                                     failure = ex
+                                 Finally
+                                     answering.Stop()
+                                     For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         form.Dispose()
+                                     Next
+                                 End Try
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        If Not ui.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The UI thread did not finish")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If form.GetType().Name = "MessageBoxForm" Then
+                Prompts.Add(CStr(form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)))
+                form.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Answer).PerformClick()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Pumps messages until done() holds, or fails after the given seconds.</summary>
+    Public Sub WaitFor(ByVal done As Func(Of Boolean), ByVal seconds As Integer)
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        While Not done()
+            If DateTime.Now > until Then Throw New TimeoutException("Waited " & seconds & " s in vain")
+            Application.DoEvents()
+            Thread.Sleep(50)
+        End While
+    End Sub
+
+    ''' <summary>
+    ''' The main form as the program makes it, its default instance, shown with the given command line
+    ''' and with Encode360.exe in place of the test host as the entry assembly.
+    ''' </summary>
+    Public Function ShowMainForm(ByVal ParamArray args As String()) As form_Encode360
+        Dim app As Object = Encode360.My.MyProject.Application
+        Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", hidden).SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)(args))
+        GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", hidden).SetValue(app, New ApplicationServices.AssemblyInfo(GetType(form_Encode360).Assembly))
+        Dim form As form_Encode360 = Encode360.My.MyProject.Forms.form_Encode360
+        form.Show()
+        WaitFor(Function() form.Visible, 10)
+        Application.DoEvents()
+        Return form
+    End Function
+
+    Public Function Log() As String
+        Return Encode360.My.MyProject.Forms.form_DebugInfo.richTextBox_Logging.Text
+    End Function
+End Module

@@ -277,7 +277,7 @@ Partial Public Class form_Encode360
 
                 Dim _AVSI As String
 
-                _AVSI = My.Computer.FileSystem.GetFileInfo(strInputFileName).Extension
+                _AVSI = My.Computer.FileSystem.GetFileInfo(file).Extension
 
                 Select Case _AVSI
                     Case "AVS"
@@ -286,7 +286,7 @@ Partial Public Class form_Encode360
                         ' The script is named after the source's file name without its folder, so
                         ' it is written relative to the current directory. It is deleted again
                         ' once FFmpeg has run.
-                        strAviSynthFile = My.Computer.FileSystem.GetFileInfo(strInputFileName).Name.Replace(My.Computer.FileSystem.GetFileInfo(strInputFileName).Extension, Nothing) & ".AVS"
+                        strAviSynthFile = My.Computer.FileSystem.GetFileInfo(file).Name.Replace(My.Computer.FileSystem.GetFileInfo(file).Extension, Nothing) & ".AVS"
                         Dim writerAve As IO.TextWriter = My.Computer.FileSystem.OpenTextFileWriter(strAviSynthFile, False)
                         ' The script only opens the source through DirectShowSource, so FFmpeg
                         ' reads the file by way of AviSynth.

@@ -12,11 +12,8 @@ Module Harness
     Public ReadOnly Opened As String = Path.Combine(Work, "opened.txt")
     Public Answer As String = "OK"
     Public Prompts As New List(Of String)
-    Private ready As Boolean
 
-    Private Sub Prepare()
-        If ready Then Return
-        ready = True
+    Sub New()
         Directory.CreateDirectory(Path.Combine(Work, "bin"))
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Work, "registry"))
         File.WriteAllText(Path.Combine(Work, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & Opened & "'" & vbLf)
@@ -26,12 +23,11 @@ Module Harness
     End Sub
 
     Public Sub Register()
-        Process.Start(Path.Combine(Stubs, "register")).WaitForExit()
+        Run(Path.Combine(Stubs, "register"), "")
     End Sub
 
     ''' <summary>Runs body on a new STA thread that pumps messages, and rethrows what it threw.</summary>
     Public Sub OnUi(ByVal body As Action)
-        Prepare()
         Prompts.Clear()
         Answer = "OK"
         Dim failure As Exception = Nothing
@@ -90,6 +86,22 @@ Module Harness
         Application.DoEvents()
         Return form
     End Function
+
+    ''' <summary>Makes (once) a clip in the work folder: ffmpeg's test pattern, and a tone when channels > 0.</summary>
+    Public Function Clip(ByVal name As String, ByVal size As String, ByVal rate As String, ByVal channels As Integer) As String
+        Dim file As String = Path.Combine(Work, name)
+        If Not IO.File.Exists(file) Then
+            Dim audio As String = If(channels > 0, " -f lavfi -i sine=sample_rate=44100 -ac " & channels & " -c:a ac3", "")
+            Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=" & size & ":rate=" & rate & audio & " -t 2 -c:v mpeg4 -shortest """ & file & """")
+        End If
+        Return file
+    End Function
+
+    Public Sub Run(ByVal program As String, ByVal arguments As String)
+        Dim child As Process = Process.Start(New ProcessStartInfo(program, arguments) With {.UseShellExecute = False})
+        child.WaitForExit()
+        If child.ExitCode <> 0 Then Throw New Exception(program & " " & arguments & " failed")
+    End Sub
 
     Public Function Log() As String
         Return Encode360.My.MyProject.Forms.form_DebugInfo.richTextBox_Logging.Text

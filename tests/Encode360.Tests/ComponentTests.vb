@@ -1,0 +1,42 @@
+Imports Encode360
+Imports Microsoft.Win32
+
+Public Class ComponentTests
+    <Fact>
+    Public Sub AMissingFilterIsOfferedForDownloadAndAviSynthOnlyDisablesItsBox()
+        Try
+            Registry.LocalMachine.DeleteSubKeyTree("Software\GNU\ffdshow")
+            Registry.LocalMachine.DeleteSubKeyTree("Software\AVISynth")
+            File.Delete(Opened)
+            OnUi(Sub()
+                     Dim form As form_Encode360 = ShowMainForm()
+                     Assert.Single(Prompts)
+                     Assert.StartsWith("FFDShow does not seem to be installed", Prompts(0))
+                     Assert.Equal(module_Globals.strFFDShowDownloadURL, File.ReadAllText(Opened).Trim())
+                     Assert.True(form.Visible)
+                     Assert.False(form.checkBox_UseAviSynth.Enabled)
+                     Assert.Equal("&Use AviSynth (not installed)", form.checkBox_UseAviSynth.Text)
+                 End Sub)
+        Finally
+            Register()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelAtAComponentPromptEndsTheProgram()
+        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppContext.BaseDirectory, "Encode360.exe") & """") With {.UseShellExecute = False}
+        start.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Work, "empty-registry")
+        Dim program As Process = Process.Start(start)
+        Try
+            Dim until As DateTime = DateTime.Now.AddSeconds(30)
+            While Not program.WaitForExit(2000) AndAlso DateTime.Now < until
+                Run("xdotool", "key Escape")
+            End While
+            ' Mono may end it with 255 rather than Environment.Exit's 0: its finalizers then dispose
+            ' the forms, which can throw while the process is going down.
+            Assert.True(program.HasExited)
+        Finally
+            If Not program.HasExited Then program.Kill()
+        End Try
+    End Sub
+End Class

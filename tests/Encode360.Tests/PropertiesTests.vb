@@ -1,0 +1,69 @@
+Imports Encode360
+
+Public Class PropertiesTests
+    Private Shared Function Shown(ByVal form As form_Encode360) As String()
+        Return {form.label_VideoDuration.Text, form.label_VideoType.Text, form.label_VideoResolution.Text, form.label_VideoAspectRatio.Text,
+                form.label_VideoBitRate.Text, form.label_VideoFPS.Text, form.label_AudioType.Text, form.label_AudioHz.Text,
+                form.label_AudioChannels.Text, form.label_AudioBitRate.Text}
+    End Function
+
+    Private Shared Sub SelectOnly(ByVal form As form_Encode360, ByVal ParamArray indexes As Integer())
+        form.listView.SelectedItems.Clear()
+        For Each index As Integer In indexes
+            form.listView.Items(index).Selected = True
+        Next
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub SelectingAFileShowsItsStreamsAndSeveralShowTheirCount()
+        OnUi(Sub()
+                 Dim form As form_Encode360 = ShowMainForm(Clip("clip.avi", "320x240", "25", 2), Clip("silent.avi", "640x360", "30000/1001", 0))
+                 SelectOnly(form, 0)
+                 Dim properties As String() = Shown(form)
+                 Assert.StartsWith("00:00:02.0", properties(0))
+                 Assert.Equal({"MPEG4", "320x240", "4:3"}, properties.Skip(1).Take(3))
+                 Assert.True(CInt(properties(4)) > 0)
+                 Assert.Equal({"25.00", "AC3", "44100", "STEREO"}, properties.Skip(5).Take(4))
+                 Assert.True(CInt(properties(9)) > 0)
+                 SelectOnly(form, 1)
+                 Assert.Equal({"640x360", "16:9", "29.97"}, {form.label_VideoResolution.Text, form.label_VideoAspectRatio.Text, form.label_VideoFPS.Text})
+                 Assert.Equal({"N/A", "N/A", "N/A", "N/A"}, Shown(form).Skip(6))
+                 SelectOnly(form, 0, 1)
+                 Assert.Equal("Selected 2 items", form.toolStripLabel_Status.Text)
+                 Assert.All(Shown(form), Sub(text) Assert.Equal("", text))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WithAviSynthThePropertiesComeThroughATemporaryScript()
+        OnUi(Sub()
+                 Dim form As form_Encode360 = ShowMainForm(Clip("clip.avi", "320x240", "25", 2))
+                 form.checkBox_UseAviSynth.Checked = True
+                 Try
+                     SelectOnly(form, 0)
+                     Assert.Contains("FFMpeg.Exe -i ""clip.AVS""", Log())
+                     Assert.Equal({"MPEG4", "320x240", "4:3"}, Shown(form).Skip(1).Take(3))
+                     Assert.False(File.Exists(Path.Combine(Environment.CurrentDirectory, "clip.AVS")))
+                 Finally
+                     form.checkBox_UseAviSynth.Checked = False
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheParserAppliesItsRulesAndAnUnreadableFileShowsNothing()
+        Dim bad As String = Path.Combine(Work, "bad.avi")
+        File.WriteAllText(bad, "not a video")
+        OnUi(Sub()
+                 Dim form As form_Encode360 = ShowMainForm(Clip("wide.avi", "720x480", "2", 6), Clip("mono.avi", "320x240", "25", 1), bad)
+                 SelectOnly(form, 0)
+                 ' 720x480 is exactly 1.5 wide, so 16:9; a rate below 5 becomes 29.97; six channels read as 5:1.
+                 Assert.Equal({"16:9", "29.97", "5:1"}, {form.label_VideoAspectRatio.Text, form.label_VideoFPS.Text, form.label_AudioChannels.Text})
+                 SelectOnly(form, 1)
+                 Assert.Equal("MONO", form.label_AudioChannels.Text)
+                 SelectOnly(form, 2)
+                 Assert.All(Shown(form), Sub(text) Assert.Equal("N/A", text))
+             End Sub)
+    End Sub
+End Class

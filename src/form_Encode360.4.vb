@@ -23,6 +23,7 @@ Partial Public Class form_Encode360
         Call subLogDebugInfo("[INFO] " & computerCodePath & ": Event Raised", False)
 
         boolBatchComplete = False
+        boolStopButtonPressed = False
         strInputFilesCount = listView.Items.Count
 
         For Each item As ListViewItem In listView.Items
@@ -81,7 +82,7 @@ Partial Public Class form_Encode360
                         wmeEncParams.intVideoHeight = intOutputVideoHeight
                         wmeEncParams.intVideoWidth = intOutputVideoWidth
                     Else
-                        wmeEncParams.intVideoHeight = intOutputVideoHeight
+                        wmeEncParams.intVideoHeight = intVideoHeight
                         wmeEncParams.intVideoWidth = intVideoWidth
                     End If
                     wmeEncParams.strVideoCodec = wmaOutputFormat

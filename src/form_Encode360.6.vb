@@ -70,7 +70,7 @@ Partial Public Class form_Encode360
 
         form_DebugInfo.Show()
     End Sub
-    Private Sub subEventEncoderStateChange(ByVal wmeEncoderState As WMEncoderLib.WMENC_ENCODER_STATE)
+    Private Sub subEventEncoderStateChange(ByVal wmeEncoderState As WMEncoderLib.WMENC_ENCODER_STATE) Handles objWMEncoder.OnStateChange
         Const msg_SOURCE As String = "Support/subEventEncoderStateChange"
         subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised: " & wmeEncoderState.ToString(), False)
 

@@ -238,7 +238,7 @@ Namespace WMEncoderLib
 
         Public Property VBRMode(ByVal enumSrcType As WMENC_SOURCE_TYPE, ByVal iRenditionIndex As Integer) As WMENC_PROFILE_VBR_MODE Implements IWMEncProfile2.VBRMode
             Get
-                Return m_VBRModes(enumSrcType)
+                m_VBRModes.TryGetValue(enumSrcType, VBRMode)
             End Get
             Set(ByVal value As WMENC_PROFILE_VBR_MODE)
                 m_VBRModes(enumSrcType) = value

@@ -4,6 +4,9 @@ Imports Microsoft.Win32
 Public Class ComponentTests
     <Fact>
     Public Sub AMissingFilterIsOfferedForDownloadAndAviSynthOnlyDisablesItsBox()
+        ' Removed and put back in this process, since Mono keeps the registry it has read in memory.
+        Dim ffdshow As Object = Registry.GetValue(Hklm & "GNU\ffdshow", "pth", "")
+        Dim aviSynth As Object = Registry.GetValue(Hklm & "AVISynth", "", "")
         Try
             Registry.LocalMachine.DeleteSubKeyTree("Software\GNU\ffdshow")
             Registry.LocalMachine.DeleteSubKeyTree("Software\AVISynth")
@@ -18,7 +21,8 @@ Public Class ComponentTests
                      Assert.Equal("&Use AviSynth (not installed)", form.checkBox_UseAviSynth.Text)
                  End Sub)
         Finally
-            Register()
+            Registry.SetValue(Hklm & "GNU\ffdshow", "pth", ffdshow)
+            Registry.SetValue(Hklm & "AVISynth", "", aviSynth)
         End Try
     End Sub
 

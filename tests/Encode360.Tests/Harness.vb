@@ -10,6 +10,7 @@ Module Harness
     Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "encode360-tests-" & Process.GetCurrentProcess().Id)
     Public ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "..", "stubs"))
     Public ReadOnly Opened As String = Path.Combine(Work, "opened.txt")
+    Public Const Hklm As String = "HKEY_LOCAL_MACHINE\Software\"
     Public Answer As String = "OK"
     Public Prompts As New List(Of String)
 
@@ -19,10 +20,6 @@ Module Harness
         File.WriteAllText(Path.Combine(Work, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & Opened & "'" & vbLf)
         Shell("chmod +x " & Path.Combine(Work, "bin", "xdg-open"), AppWinStyle.Hide, True)
         Environment.SetEnvironmentVariable("PATH", Path.Combine(Work, "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Register()
-    End Sub
-
-    Public Sub Register()
         Run(Path.Combine(Stubs, "register"), "")
     End Sub
 
@@ -88,11 +85,11 @@ Module Harness
     End Function
 
     ''' <summary>Makes (once) a clip in the work folder: ffmpeg's test pattern, and a tone when channels > 0.</summary>
-    Public Function Clip(ByVal name As String, ByVal size As String, ByVal rate As String, ByVal channels As Integer) As String
+    Public Function Clip(ByVal name As String, ByVal size As String, ByVal rate As String, ByVal channels As Integer, Optional ByVal seconds As Integer = 2) As String
         Dim file As String = Path.Combine(Work, name)
         If Not IO.File.Exists(file) Then
             Dim audio As String = If(channels > 0, " -f lavfi -i sine=sample_rate=44100 -ac " & channels & " -c:a ac3", "")
-            Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=" & size & ":rate=" & rate & audio & " -t 2 -c:v mpeg4 -shortest """ & file & """")
+            Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=" & size & ":rate=" & rate & audio & " -t " & seconds & " -c:v mpeg4 -shortest """ & file & """")
         End If
         Return file
     End Function

@@ -7,11 +7,15 @@ Imports Encode360
 ''' answered with the button named in Answer, and their texts kept in Prompts.
 ''' </summary>
 Module Harness
+    ' Tests read these fields before they touch the registry, so that Mono's registry is first
+    ' opened after MONO_REGISTRY_PATH is set below.
     Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "encode360-tests-" & Process.GetCurrentProcess().Id)
     Public ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "..", "stubs"))
     Public ReadOnly Opened As String = Path.Combine(Work, "opened.txt")
-    Public Const Hklm As String = "HKEY_LOCAL_MACHINE\Software\"
+    Public ReadOnly Hklm As String = "HKEY_LOCAL_MACHINE\Software\"
     Public Answer As String = "OK"
+    ''' <summary>What to do, once, with the next modal dialog that is not a message box.</summary>
+    Public OnDialog As Action
     Public Prompts As New List(Of String)
 
     Sub New()
@@ -21,12 +25,16 @@ Module Harness
         Shell("chmod +x " & Path.Combine(Work, "bin", "xdg-open"), AppWinStyle.Hide, True)
         Environment.SetEnvironmentVariable("PATH", Path.Combine(Work, "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
         Run(Path.Combine(Stubs, "register"), "")
+        ' A window manager, so that a window can be minimized; it leaves at once where one runs.
+        Process.Start(New ProcessStartInfo("openbox") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Thread.Sleep(1000)
     End Sub
 
     ''' <summary>Runs body on a new STA thread that pumps messages, and rethrows what it threw.</summary>
     Public Sub OnUi(ByVal body As Action)
         Prompts.Clear()
         Answer = "OK"
+        OnDialog = Nothing
         Dim failure As Exception = Nothing
         Dim ui As New Thread(Sub()
                                  Dim answering As New System.Windows.Forms.Timer With {.Interval = 200}
@@ -54,8 +62,19 @@ Module Harness
             If form.GetType().Name = "MessageBoxForm" Then
                 Prompts.Add(CStr(form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)))
                 form.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Answer).PerformClick()
+            ElseIf form.Modal AndAlso OnDialog IsNot Nothing Then
+                Dim answering As Action = OnDialog
+                OnDialog = Nothing
+                answering()
             End If
         Next
+    End Sub
+
+    ''' <summary>Clicks a button kept in a private field of a file dialog, after setting the text of another.</summary>
+    Public Sub Press(ByVal dialog As Object, ByVal fieldName As String, ByVal buttonName As String, ByVal text As String)
+        Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        CType(GetType(FileDialog).GetField(fieldName, hidden).GetValue(dialog), Control).Text = text
+        CType(GetType(FileDialog).GetField(buttonName, hidden).GetValue(dialog), Button).PerformClick()
     End Sub
 
     ''' <summary>Pumps messages until done() holds, or fails after the given seconds.</summary>

@@ -28,19 +28,9 @@ Public Class ComponentTests
 
     <Fact>
     Public Sub CancelAtAComponentPromptEndsTheProgram()
-        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppContext.BaseDirectory, "Encode360.exe") & """") With {.UseShellExecute = False}
-        start.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Work, "empty-registry")
-        Dim program As Process = Process.Start(start)
-        Try
-            Dim until As DateTime = DateTime.Now.AddSeconds(30)
-            While Not program.WaitForExit(2000) AndAlso DateTime.Now < until
-                Run("xdotool", "key Escape")
-            End While
-            ' Mono may end it with 255 rather than Environment.Exit's 0: its finalizers then dispose
-            ' the forms, which can throw while the process is going down.
-            Assert.True(program.HasExited)
-        Finally
-            If Not program.HasExited Then program.Kill()
-        End Try
+        Dim program As Process = KeysUntilItEnds(New ProcessStartInfo("mono", """" & Path.Combine(AppContext.BaseDirectory, "Encode360.exe") & """"), "empty-registry", "Escape")
+        ' Mono may end it with 255 rather than Environment.Exit's 0: its finalizers then dispose
+        ' the forms, which can throw while the process is going down.
+        Assert.True(program.HasExited)
     End Sub
 End Class

@@ -22,7 +22,7 @@ Module Harness
         Directory.CreateDirectory(Path.Combine(Work, "bin"))
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Work, "registry"))
         File.WriteAllText(Path.Combine(Work, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & Opened & "'" & vbLf)
-        Shell("chmod +x " & Path.Combine(Work, "bin", "xdg-open"), AppWinStyle.Hide, True)
+        Run("chmod", "+x " & Path.Combine(Work, "bin", "xdg-open"))
         Environment.SetEnvironmentVariable("PATH", Path.Combine(Work, "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
         Run(Path.Combine(Stubs, "register"), "")
         ' A window manager, so that a window can be minimized; it leaves at once where one runs.
@@ -96,6 +96,8 @@ Module Harness
         Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", hidden).SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)(args))
         GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", hidden).SetValue(app, New ApplicationServices.AssemblyInfo(GetType(form_Encode360).Assembly))
+        ' As at a fresh start: an earlier test's /AUTO leaves automatic mode on.
+        module_Globals.boolAutomaticMode = False
         Dim form As form_Encode360 = Encode360.My.MyProject.Forms.form_Encode360
         form.Show()
         WaitFor(Function() form.Visible, 10)
@@ -111,6 +113,26 @@ Module Harness
             Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=" & size & ":rate=" & rate & audio & " -t " & seconds & " -c:v mpeg4 -shortest """ & file & """")
         End If
         Return file
+    End Function
+
+    ''' <summary>
+    ''' Starts a program with its machine registry in the given folder, presses the keys until it ends
+    ''' (within 30 s) and returns it, ended or not.
+    ''' </summary>
+    Public Function KeysUntilItEnds(ByVal start As ProcessStartInfo, ByVal registry As String, ByVal keys As String) As Process
+        start.UseShellExecute = False
+        start.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Work, registry)
+        Dim program As Process = Process.Start(start)
+        Try
+            Run("timeout", "60 xdotool search --sync --name ""^Encode360 2.0b2$""")
+            Dim until As DateTime = DateTime.Now.AddSeconds(30)
+            While Not program.WaitForExit(2000) AndAlso DateTime.Now < until
+                Run("xdotool", "key " & keys)
+            End While
+            Return program
+        Finally
+            If Not program.HasExited Then program.Kill()
+        End Try
     End Function
 
     Public Sub Run(ByVal program As String, ByVal arguments As String)

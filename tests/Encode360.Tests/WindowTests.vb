@@ -132,19 +132,9 @@ Public Class WindowTests
 
     <Fact>
     Public Sub FileExitEndsTheStartedProgram()
-        Dim start As New ProcessStartInfo(Path.Combine(Stubs, "..", "encode360")) With {.UseShellExecute = False}
-        start.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Work, "registry")
-        Dim program As Process = Process.Start(start)
-        Try
-            Run("xdotool", "search --sync --name ""^Encode360 2.0b2$""")
-            Dim until As DateTime = DateTime.Now.AddSeconds(30)
-            While Not program.WaitForExit(2000) AndAlso DateTime.Now < until
-                Run("xdotool", "key alt+f Up Return")
-            End While
-            Assert.True(program.HasExited)
-            Assert.Equal(0, program.ExitCode)
-        Finally
-            If Not program.HasExited Then program.Kill()
-        End Try
+        ' Started with the README's start command.
+        Dim program As Process = KeysUntilItEnds(New ProcessStartInfo(Path.Combine(Stubs, "..", "encode360")), "registry", "alt+f Up Return")
+        Assert.True(program.HasExited)
+        Assert.Equal(0, program.ExitCode)
     End Sub
 End Class

@@ -29,10 +29,14 @@ Partial Public Class form_Encode360
         Dim strFunctionName As String = "Event/notifyIconDoubleClick"
         Call subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
-        ' The hidden form must be shown before its state is restored. Restoring first would leave
-        ' it hidden.
-        Me.Show()
+        ' The state is restored before the form is shown, and the window manager is given the time
+        ' to restore it: under Mono, showing a form that is still minimized raises Resize, which
+        ' hides it again.
         Me.WindowState = FormWindowState.Normal
+        While Me.WindowState = FormWindowState.Minimized
+            Application.DoEvents()
+        End While
+        Me.Show()
         Me.BringToFront()
         ' The tray icon is hidden again, so it is only visible while the form is hidden.
         Me.notifyIcon.Visible = False

@@ -104,12 +104,18 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub MinimizingHidesTheWindowBehindTheTrayIcon()
+    Public Sub MinimizingHidesTheWindowBehindTheTrayIconAndADoubleClickBringsItBack()
         OnUi(Sub()
                  Dim form As form_Encode360 = ShowMainForm()
                  form.WindowState = FormWindowState.Minimized
                  WaitFor(Function() Not form.Visible, 5)
                  Assert.True(form.notifyIcon.Visible)
+                 Raise(form.notifyIcon, "OnDoubleClick")
+                 Threading.Thread.Sleep(1000)
+                 Application.DoEvents()
+                 Assert.True(form.Visible)
+                 Assert.Equal(FormWindowState.Normal, form.WindowState)
+                 Assert.False(form.notifyIcon.Visible)
              End Sub)
     End Sub
 

@@ -258,7 +258,8 @@ Partial Public Class form_Encode360
         strAppTitle & " is DonationWare. Please donate something if you feel that this app is worthy." & vbNewLine & vbNewLine & _
         "Want to make a donation? Clicking Yes will bring you to the PayPal donation page.", MsgBoxStyle.YesNo, strAppTitle)
 
-        ' Yes opens strPayPalURL with the shell's default handler. No only closes the box.
+        ' Yes opens strPayPalURL with the desktop's URL handler, xdg-open (Mono's shell execute
+        ' cannot open a URL). No only closes the box.
         If intSendPayPalQuestion = MsgBoxResult.Yes Then
             System.Diagnostics.Process.Start("xdg-open", strPayPalURL)
         End If

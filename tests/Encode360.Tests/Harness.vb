@@ -77,6 +77,11 @@ Module Harness
         CType(GetType(FileDialog).GetField(buttonName, hidden).GetValue(dialog), Button).PerformClick()
     End Sub
 
+    ''' <summary>Raises an event as the control itself does, through its protected On method.</summary>
+    Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
+        target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+    End Sub
+
     ''' <summary>Pumps messages until done() holds, or fails after the given seconds.</summary>
     Public Sub WaitFor(ByVal done As Func(Of Boolean), ByVal seconds As Integer)
         Dim until As DateTime = DateTime.Now.AddSeconds(seconds)

@@ -45,10 +45,9 @@ Public Class ListTests
                  Dim form As form_Encode360 = ShowMainForm()
                  Dim data As New DataObject(DataFormats.FileDrop, {Path.Combine(files, "d.txt"), Path.Combine(files, "c.avs")})
                  Dim drop As New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
-                 Dim raise = Sub(name As String) GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {drop})
-                 raise("OnDragEnter")
+                 Raise(form, "OnDragEnter", drop)
                  Assert.Equal(DragDropEffects.Copy, drop.Effect)
-                 raise("OnDragDrop")
+                 Raise(form, "OnDragDrop", drop)
                  Assert.Equal({"c.avs"}, Queued(form))
              End Sub)
     End Sub

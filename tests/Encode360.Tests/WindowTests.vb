@@ -2,10 +2,6 @@ Imports Encode360
 Imports Microsoft.Win32
 
 Public Class WindowTests
-    Private Shared Sub Raise(ByVal target As Object, ByVal method As String)
-        target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(EventArgs)}, Nothing).Invoke(target, {EventArgs.Empty})
-    End Sub
-
     <Fact>
     Public Sub TheOutputResolutionFollowsTheTVFrameAndFractionAndIsNAWithoutAutoScale()
         OnUi(Sub()
@@ -13,16 +9,16 @@ Public Class WindowTests
                  form.checkBox_AutoScale.Checked = True
                  form.comboBox_TVResolution.SelectedIndex = 12
                  form.comboBox_OutputSize.SelectedIndex = 0
-                 Raise(form.comboBox_TVResolution, "OnSelectionChangeCommitted")
+                 Raise(form.comboBox_TVResolution, "OnSelectionChangeCommitted", EventArgs.Empty)
                  Assert.Equal("1440x1080", form.label_OutputResolution.Text)
                  ' 3/4 of 320x240 halves is 240x180, scaled by 2.25 and doubled: 1080x810.
                  form.comboBox_OutputSize.SelectedIndex = 1
-                 Raise(form.comboBox_OutputSize, "OnSelectionChangeCommitted")
+                 Raise(form.comboBox_OutputSize, "OnSelectionChangeCommitted", EventArgs.Empty)
                  Assert.Equal("1080x810", form.label_OutputResolution.Text)
                  ' A TV frame narrower than the video limits the width: 640x480 into 1280x1024 at full size.
                  form.comboBox_TVResolution.SelectedIndex = 10
                  form.comboBox_OutputSize.SelectedIndex = 0
-                 Raise(form.comboBox_TVResolution, "OnSelectionChangeCommitted")
+                 Raise(form.comboBox_TVResolution, "OnSelectionChangeCommitted", EventArgs.Empty)
                  Assert.Equal("1280x960", form.label_OutputResolution.Text)
                  form.checkBox_AutoScale.Checked = False
                  Assert.Equal("N/A", form.label_OutputResolution.Text)
@@ -110,7 +106,7 @@ Public Class WindowTests
                  form.WindowState = FormWindowState.Minimized
                  WaitFor(Function() Not form.Visible, 5)
                  Assert.True(form.notifyIcon.Visible)
-                 Raise(form.notifyIcon, "OnDoubleClick")
+                 Raise(form.notifyIcon, "OnDoubleClick", EventArgs.Empty)
                  Threading.Thread.Sleep(1000)
                  Application.DoEvents()
                  Assert.True(form.Visible)

@@ -139,8 +139,7 @@ Namespace WMEncoderLib
         End Sub
 
         Private Sub Poll(ByVal sender As Object, ByVal e As EventArgs) Handles m_Poll.Tick
-            Dim exited As Boolean = m_Process.HasExited
-            If exited Then
+            If m_Process.HasExited Then
                 m_Process.WaitForExit()
                 m_RunState = WMENC_ENCODER_STATE.WMENC_ENCODER_STOPPED
                 m_PendingStates.Enqueue(WMENC_ENCODER_STATE.WMENC_ENCODER_STOPPED)
@@ -384,10 +383,8 @@ Namespace WMEncoderLib
     ''' <summary>No DRM profiles are installed, so the collection is empty.</summary>
     Public Class IWMDRMContentAuthor
         Public ReadOnly Property DRMProfileCollection As New IWMDRMProfileCollection
-        Private m_SessionProfileID As String
-
+        ''' <summary>With no DRM here, a session profile changes nothing.</summary>
         Public Sub SetSessionDRMProfile(ByVal bstrProfileID As String, ByVal pvarCustomData As Object)
-            m_SessionProfileID = bstrProfileID
         End Sub
     End Class
 

@@ -195,13 +195,14 @@ Partial Public Class form_Encode360
         Dim strSupportedFormatsList As String = Nothing
         ' Extension
         For Each strExtension As String In arrSupportedFormats
-            ' Prepending reverses the order and leaves a trailing semicolon. For {"AVI", "AVS"}
-            ' the result is "*.AVS;*.AVI;".
-            strSupportedFormatsList = "*." & strExtension & ";" & strSupportedFormatsList
+            ' Prepending reverses the order and leaves a trailing semicolon. Each extension is
+            ' given in both cases, for dialogs that match patterns case by case. For {"AVI", "AVS"}
+            ' the result is "*.AVS;*.avs;*.AVI;*.avi;".
+            strSupportedFormatsList = "*." & strExtension & ";*." & strExtension.ToLower() & ";" & strSupportedFormatsList
         Next
         subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": " & strSupportedFormatsList, False)
         ' The return has no declared type, so it comes back as Object. Example: "Supported Video
-        ' Files|*.AVS;*.AVI;|All Files|*.*" for an OpenFileDialog filter.
+        ' Files|*.AVS;*.avs;*.AVI;*.avi;|All Files|*.*" for an OpenFileDialog filter.
         Return "Supported Video Files|" & strSupportedFormatsList & "|All Files|*.*"
     End Function
     ''' <summary>

@@ -19,9 +19,17 @@ Public Class ListTests
         Dim files As String = Folder()
         OnUi(Sub()
                  Dim form As form_Encode360 = ShowMainForm()
-                 OnDialog = Sub() Press(form.openFileDialog, "fileNameComboBox", "openSaveButton", """" & Path.Combine(files, "a.avi") & """ """ & Path.Combine(files, "d.txt") & """ """ & Path.Combine(files, "B.MKV") & """")
+                 form.openFileDialog.InitialDirectory = files
+                 Dim offered As String() = Nothing
+                 OnDialog = Sub()
+                                Dim view As Object = GetType(FileDialog).GetField("mwfFileView", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form.openFileDialog)
+                                offered = CType(view, ListView).Items.Cast(Of ListViewItem).Select(Function(item) item.Text).OrderBy(Function(name) name, StringComparer.Ordinal).ToArray()
+                                Press(form.openFileDialog, "fileNameComboBox", "openSaveButton", """" & Path.Combine(files, "a.avi") & """ """ & Path.Combine(files, "d.txt") & """ """ & Path.Combine(files, "B.MKV") & """")
+                            End Sub
                  form.toolStripMenuItem_AddFile.PerformClick()
-                 Assert.Equal("Supported Video Files|*.XVID;*.VOB;*.MPEG;*.MPG;*.MP4;*.MKV;*.M2V;*.DIVX;*.AVS;*.AVI;|All Files|*.*", form.openFileDialog.Filter)
+                 Assert.Equal("Supported Video Files|*.XVID;*.xvid;*.VOB;*.vob;*.MPEG;*.mpeg;*.MPG;*.mpg;*.MP4;*.mp4;*.MKV;*.mkv;*.M2V;*.m2v;*.DIVX;*.divx;*.AVS;*.avs;*.AVI;*.avi;|All Files|*.*", form.openFileDialog.Filter)
+                 ' The folder and the videos are offered whatever the case of their names; the text file is not.
+                 Assert.Equal({"B.MKV", "a.avi", "c.avs", "inner"}, offered)
                  Assert.Equal({"a.avi", "B.MKV"}, Queued(form))
              End Sub)
     End Sub

@@ -274,9 +274,13 @@ Namespace WMEncoderLib
         End Function
     End Class
 
-    ''' <summary>One audience holds one audio and one video stream, so the index is not kept.</summary>
+    ''' <summary>
+    ''' One audience holds one audio and one video stream, so each setting is a one-element array that the
+    ''' callers index with 0. VideoFPS is frames per second times 1000; VideoCompressionQuality is 0 to 100
+    ''' and sets ffmpeg's quantiser, from 31 down to 2; VideoKeyFrameDistance is in milliseconds.
+    ''' </summary>
     Public Class IWMEncAudienceObj
-        Private m_AudioCodec, m_VideoCodec, m_VideoWidth, m_VideoHeight, m_VideoFPS, m_VideoBufferSize, m_VideoQuality, m_VideoKeyFrameDistance As Integer
+        Public ReadOnly AudioCodec(0), VideoCodec(0), VideoWidth(0), VideoHeight(0), VideoFPS(0), VideoBufferSize(0), VideoCompressionQuality(0), VideoKeyFrameDistance(0) As Integer
         Friend m_AudioChannels, m_AudioSampleRate, m_AudioQuality As Integer
 
         Public Sub SetAudioConfig(ByVal nIndex As Integer, ByVal nChannels As Integer, ByVal nSamplesPerSec As Integer, ByVal nBitrate As Integer, ByVal nBitsPerSample As Integer)
@@ -284,81 +288,6 @@ Namespace WMEncoderLib
             m_AudioSampleRate = nSamplesPerSec
             m_AudioQuality = nBitrate
         End Sub
-
-        Public Property AudioCodec(ByVal nIndex As Integer) As Integer
-            Get
-                Return m_AudioCodec
-            End Get
-            Set(ByVal value As Integer)
-                m_AudioCodec = value
-            End Set
-        End Property
-
-        Public Property VideoCodec(ByVal nIndex As Integer) As Integer
-            Get
-                Return m_VideoCodec
-            End Get
-            Set(ByVal value As Integer)
-                m_VideoCodec = value
-            End Set
-        End Property
-
-        Public Property VideoWidth(ByVal nIndex As Integer) As Integer
-            Get
-                Return m_VideoWidth
-            End Get
-            Set(ByVal value As Integer)
-                m_VideoWidth = value
-            End Set
-        End Property
-
-        Public Property VideoHeight(ByVal nIndex As Integer) As Integer
-            Get
-                Return m_VideoHeight
-            End Get
-            Set(ByVal value As Integer)
-                m_VideoHeight = value
-            End Set
-        End Property
-
-        ''' <summary>Frames per second times 1000.</summary>
-        Public Property VideoFPS(ByVal nIndex As Integer) As Integer
-            Get
-                Return m_VideoFPS
-            End Get
-            Set(ByVal value As Integer)
-                m_VideoFPS = value
-            End Set
-        End Property
-
-        Public Property VideoBufferSize(ByVal nIndex As Integer) As Integer
-            Get
-                Return m_VideoBufferSize
-            End Get
-            Set(ByVal value As Integer)
-                m_VideoBufferSize = value
-            End Set
-        End Property
-
-        ''' <summary>0 to 100; it sets ffmpeg's quantiser, from 31 down to 2.</summary>
-        Public Property VideoCompressionQuality(ByVal nIndex As Integer) As Integer
-            Get
-                Return m_VideoQuality
-            End Get
-            Set(ByVal value As Integer)
-                m_VideoQuality = value
-            End Set
-        End Property
-
-        ''' <summary>In milliseconds.</summary>
-        Public Property VideoKeyFrameDistance(ByVal nIndex As Integer) As Integer
-            Get
-                Return m_VideoKeyFrameDistance
-            End Get
-            Set(ByVal value As Integer)
-                m_VideoKeyFrameDistance = value
-            End Set
-        End Property
     End Class
 
     Public Class IWMEncDisplayInfo

@@ -17,6 +17,8 @@ Module Harness
     ''' <summary>What to do, once, with the next modal dialog that is not a message box.</summary>
     Public OnDialog As Action
     Public Prompts As New List(Of String)
+    ''' <summary>Finds the private members through which the tests reach into Mono's forms and the program.</summary>
+    Public Const Hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     Sub New()
         Directory.CreateDirectory(Path.Combine(Work, "bin"))
@@ -60,7 +62,7 @@ Module Harness
     Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
         For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
             If form.GetType().Name = "MessageBoxForm" Then
-                Prompts.Add(CStr(form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)))
+                Prompts.Add(CStr(form.GetType().GetField("msgbox_text", Hidden).GetValue(form)))
                 form.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Answer).PerformClick()
             ElseIf form.Modal AndAlso OnDialog IsNot Nothing Then
                 Dim answering As Action = OnDialog
@@ -70,16 +72,20 @@ Module Harness
         Next
     End Sub
 
+    ''' <summary>A control that a file dialog keeps in a private field.</summary>
+    Public Function DialogControl(ByVal dialog As FileDialog, ByVal fieldName As String) As Control
+        Return CType(GetType(FileDialog).GetField(fieldName, Hidden).GetValue(dialog), Control)
+    End Function
+
     ''' <summary>Clicks a button kept in a private field of a file dialog, after setting the text of another.</summary>
-    Public Sub Press(ByVal dialog As Object, ByVal fieldName As String, ByVal buttonName As String, ByVal text As String)
-        Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        CType(GetType(FileDialog).GetField(fieldName, hidden).GetValue(dialog), Control).Text = text
-        CType(GetType(FileDialog).GetField(buttonName, hidden).GetValue(dialog), Button).PerformClick()
+    Public Sub Press(ByVal dialog As FileDialog, ByVal fieldName As String, ByVal buttonName As String, ByVal text As String)
+        DialogControl(dialog, fieldName).Text = text
+        CType(DialogControl(dialog, buttonName), Button).PerformClick()
     End Sub
 
     ''' <summary>Raises an event as the control itself does, through its protected On method.</summary>
     Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
-        target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+        target.GetType().GetMethod(method, Hidden, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
     ''' <summary>Pumps messages until done() holds, or fails after the given seconds.</summary>
@@ -98,9 +104,8 @@ Module Harness
     ''' </summary>
     Public Function ShowMainForm(ByVal ParamArray args As String()) As form_Encode360
         Dim app As Object = Encode360.My.MyProject.Application
-        Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", hidden).SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)(args))
-        GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", hidden).SetValue(app, New ApplicationServices.AssemblyInfo(GetType(form_Encode360).Assembly))
+        GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Hidden).SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)(args))
+        GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", Hidden).SetValue(app, New ApplicationServices.AssemblyInfo(GetType(form_Encode360).Assembly))
         ' As at a fresh start: an earlier test's /AUTO leaves automatic mode on.
         module_Globals.boolAutomaticMode = False
         Dim form As form_Encode360 = Encode360.My.MyProject.Forms.form_Encode360

@@ -22,8 +22,7 @@ Public Class ListTests
                  form.openFileDialog.InitialDirectory = files
                  Dim offered As String() = Nothing
                  OnDialog = Sub()
-                                Dim view As Object = GetType(FileDialog).GetField("mwfFileView", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form.openFileDialog)
-                                offered = CType(view, ListView).Items.Cast(Of ListViewItem).Select(Function(item) item.Text).OrderBy(Function(name) name, StringComparer.Ordinal).ToArray()
+                                offered = CType(DialogControl(form.openFileDialog, "mwfFileView"), ListView).Items.Cast(Of ListViewItem).Select(Function(item) item.Text).OrderBy(Function(name) name, StringComparer.Ordinal).ToArray()
                                 Press(form.openFileDialog, "fileNameComboBox", "openSaveButton", """" & Path.Combine(files, "a.avi") & """ """ & Path.Combine(files, "d.txt") & """ """ & Path.Combine(files, "B.MKV") & """")
                             End Sub
                  form.toolStripMenuItem_AddFile.PerformClick()

@@ -132,9 +132,8 @@ Partial Public Class form_Encode360
         Const msg_SOURCE As String = "Support/subDetermineOSPlatform"
         subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised", False)
 
-        ' The registry path changes only when the platform string contains "64"; otherwise it
-        ' keeps its 32-bit default.
-        Dim b64BitArchitecture As Boolean = My.Computer.Info.OSPlatform.Contains("64")
+        ' The registry path changes only on a 64-bit system; otherwise it keeps its 32-bit default.
+        Dim b64BitArchitecture As Boolean = Environment.Is64BitOperatingSystem
 
         If b64BitArchitecture Then
             bln64BitArchitecture = True

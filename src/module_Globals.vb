@@ -26,7 +26,7 @@ Module module_Globals
     Public strPayPalURL As String = "https://www.paypal.com/cgi-bin/webscr?cmd=_xclick&business=developer%40mail%2eexample&item_name=Encode360&no_shipping=2&no_note=1&tax=0&currency_code=EUR&lc=IE&bn=PP%2dDonationsBF&charset=UTF%2d8"
     ''' <summary>
     ''' Registry paths are relative to a hive. The active one starts at the 32-bit path and is
-    ''' switched to the WOW6432Node path when the platform check sees "64".
+    ''' switched to the WOW6432Node path when the platform check finds a 64-bit system.
     ''' </summary>
     Public Const strRegistry32BitArchitecturePath As String = "Software"
     Public Const strRegistry64BitArchitecturePath As String = "Software\WOW6432Node"

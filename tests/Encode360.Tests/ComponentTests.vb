@@ -8,8 +8,8 @@ Public Class ComponentTests
         Dim ffdshow As Object = Registry.GetValue(Hklm & "GNU\ffdshow", "pth", "")
         Dim aviSynth As Object = Registry.GetValue(Hklm & "AVISynth", "", "")
         Try
-            Registry.LocalMachine.DeleteSubKeyTree("Software\GNU\ffdshow")
-            Registry.LocalMachine.DeleteSubKeyTree("Software\AVISynth")
+            Registry.LocalMachine.DeleteSubKeyTree(Software & "\GNU\ffdshow")
+            Registry.LocalMachine.DeleteSubKeyTree(Software & "\AVISynth")
             File.Delete(Opened)
             OnUi(Sub()
                      Dim form As form_Encode360 = ShowMainForm()

@@ -2,8 +2,8 @@ Imports Encode360
 Imports Microsoft.Win32
 
 Public Class EncodeTests
-    Private Shared ReadOnly Ffdshow As String = "HKEY_CURRENT_USER\Software\GNU\ffdshow\default"
-    Private Shared ReadOnly Ac3Filter As String = "HKEY_CURRENT_USER\Software\AC3Filter\preset\Default"
+    Private Shared ReadOnly Ffdshow As String = "HKEY_CURRENT_USER\" & Software & "\GNU\ffdshow\default"
+    Private Shared ReadOnly Ac3Filter As String = "HKEY_CURRENT_USER\" & Software & "\AC3Filter\preset\Default"
 
     ''' <summary>Calls onTick every 100 ms on the UI thread while the encoding runs.</summary>
     Private Shared Function Watching(ByVal onTick As Action) As System.Windows.Forms.Timer
@@ -58,7 +58,7 @@ Public Class EncodeTests
                  form.checkBox_AutoScale.Checked = False
                  form.checkBox_AudioDownMix.Checked = True
                  form.checkBox_EncodeSubtitles.Checked = True
-                 Dim watch = Watching(Sub() during.Add(String.Join(",", Registry.GetValue("HKEY_CURRENT_USER\Software\GNU\ffdshow_audio", "mp3", ""), Registry.GetValue(Ffdshow, "isSubtitles", ""), Registry.GetValue(Ffdshow, "subAutoFlnm", ""), Registry.GetValue(Ac3Filter, "mask", ""))))
+                 Dim watch = Watching(Sub() during.Add(String.Join(",", Registry.GetValue("HKEY_CURRENT_USER\" & Software & "\GNU\ffdshow_audio", "mp3", ""), Registry.GetValue(Ffdshow, "isSubtitles", ""), Registry.GetValue(Ffdshow, "subAutoFlnm", ""), Registry.GetValue(Ac3Filter, "mask", ""))))
                  form.button_StartEncoding.PerformClick()
                  watch.Stop()
                  Assert.Equal("Encoding Finished", form.toolStripLabel_Status.Text)

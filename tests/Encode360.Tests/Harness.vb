@@ -12,7 +12,9 @@ Module Harness
     Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "encode360-tests-" & Process.GetCurrentProcess().Id)
     Public ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "..", "stubs"))
     Public ReadOnly Opened As String = Path.Combine(Work, "opened.txt")
-    Public ReadOnly Hklm As String = "HKEY_LOCAL_MACHINE\Software\"
+    ''' <summary>The registry path under a hive where the program finds the components on this system.</summary>
+    Public ReadOnly Software As String = If(Environment.Is64BitOperatingSystem, strRegistry64BitArchitecturePath, strRegistry32BitArchitecturePath)
+    Public ReadOnly Hklm As String = "HKEY_LOCAL_MACHINE\" & Software & "\"
     Public Answer As String = "OK"
     ''' <summary>What to do, once, with the next modal dialog that is not a message box.</summary>
     Public OnDialog As Action

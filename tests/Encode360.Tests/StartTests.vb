@@ -14,6 +14,8 @@ Public Class StartTests
                  Assert.Equal(42D, form.numericUpDown_VideoBitRateQuality.Value)
                  Assert.True(form.checkBox_AudioDownMix.Checked)
                  Assert.Equal("/tmp/out", form.textBox_MoveEncodedFiles.Text)
+                 ' The components are found where a 64-bit system keeps them.
+                 Assert.Equal(Environment.Is64BitOperatingSystem, Log().Contains("Platform: x64"))
                  Assert.Empty(Prompts)
                  Assert.True(form.checkBox_UseAviSynth.Enabled)
              End Sub)

@@ -280,8 +280,9 @@ Partial Public Class form_Encode360
 
                 _AVSI = My.Computer.FileSystem.GetFileInfo(file).Extension
 
-                Select Case _AVSI
-                    Case "AVS"
+                ' Extension keeps its leading dot and the name's case, so both are evened out here.
+                Select Case _AVSI.ToUpper
+                    Case ".AVS"
                         strAviSynthFile = file
                     Case Else
                         ' The script is named after the source's file name without its folder, so
@@ -447,7 +448,8 @@ Partial Public Class form_Encode360
 
         End Try
 
-        If boolUseAviSynth Then
+        ' Only a script made above is deleted; an input that is itself a script is the user's own.
+        If boolUseAviSynth And strAviSynthFile <> file Then
 
             computerCodePath = "Support/subDetermineFileProperties/UseAviSynthCleanup"
             Call subLogDebugInfo("[INFO] " & computerCodePath & ": Action Called", False)

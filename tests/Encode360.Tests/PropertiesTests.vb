@@ -37,14 +37,21 @@ Public Class PropertiesTests
 
     <Fact>
     Public Sub WithAviSynthThePropertiesComeThroughATemporaryScript()
+        Dim script As String = Path.Combine(Work, "own.avs")
+        File.WriteAllText(script, "directshowsource(""" & Clip("clip.avi", "320x240", "25", 2) & """)")
         OnUi(Sub()
-                 Dim form As form_Encode360 = ShowMainForm(Clip("clip.avi", "320x240", "25", 2))
+                 Dim form As form_Encode360 = ShowMainForm(Clip("clip.avi", "320x240", "25", 2), script)
                  form.checkBox_UseAviSynth.Checked = True
                  Try
                      SelectOnly(form, 0)
                      Assert.Contains("FFMpeg.Exe -i ""clip.AVS""", Log())
                      Assert.Equal({"MPEG4", "320x240", "4:3"}, Shown(form).Skip(1).Take(3))
                      Assert.False(File.Exists(Path.Combine(Environment.CurrentDirectory, "clip.AVS")))
+                     ' A script of the user's own is read as it is, and kept.
+                     SelectOnly(form, 1)
+                     Assert.Contains("FFMpeg.Exe -i """ & script & """", Log())
+                     Assert.Equal({"MPEG4", "320x240", "4:3"}, Shown(form).Skip(1).Take(3))
+                     Assert.True(File.Exists(script))
                  Finally
                      form.checkBox_UseAviSynth.Checked = False
                  End Try

@@ -220,7 +220,7 @@ Partial Public Class form_Encode360
             My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\*\shell\Encode360", "", "&Process with Encode360", RegistryValueKind.String)
             ' The executable path is quoted so install folders with spaces still form a single
             ' argument.
-            My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\*\shell\Encode360\Command", "", """" & My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".Exe"" ""%1%""", RegistryValueKind.String)
+            My.Computer.Registry.SetValue("HKEY_CLASSES_ROOT\*\shell\Encode360\Command", "", """" & My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".Exe"" ""%1""", RegistryValueKind.String)
         End If
     End Sub
 #End Region

@@ -88,7 +88,7 @@ Public Class WindowTests
                  If form.toolStripMenuItem_ShowEncode360InExplorer.Checked Then form.toolStripMenuItem_ShowEncode360InExplorer.PerformClick()
                  form.toolStripMenuItem_ShowEncode360InExplorer.PerformClick()
                  Assert.Equal("&Process with Encode360", Registry.GetValue(verb, "", Nothing))
-                 Assert.Equal("""" & AppContext.BaseDirectory.TrimEnd("/"c) & "\Encode360.Exe"" ""%1%""", Registry.GetValue(verb & "\Command", "", Nothing))
+                 Assert.Equal("""" & AppContext.BaseDirectory.TrimEnd("/"c) & "\Encode360.Exe"" ""%1""", Registry.GetValue(verb & "\Command", "", Nothing))
              End Sub)
         OnUi(Sub()
                  Dim form As form_Encode360 = ShowMainForm()

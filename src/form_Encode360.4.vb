@@ -393,9 +393,10 @@ Partial Public Class form_Encode360
                             strVideoFormat = strVideoFormat.Trim
                         End If
                         ' Example: "1280X720" splits on "X" into a width of 1280 and a height of
-                        ' 720.
-                        If arrFFMpegOutputLineSection.Contains("X") Then
-                            arrVideoResolution = arrFFMpegOutputLineSection.Split("X")
+                        ' 720. Only a section whose first word is digits, X, digits is read, so an X
+                        ' elsewhere, as in a codec's name, is no resolution.
+                        If arrFFMpegOutputLineSection.Trim.Split(" ")(0) Like "#*X#*" Then
+                            arrVideoResolution = arrFFMpegOutputLineSection.Trim.Split(" ")(0).Split("X")
                             intVideoWidth = arrVideoResolution(0).Trim
                             intVideoHeight = arrVideoResolution(1).Trim
                         End If

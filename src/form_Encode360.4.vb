@@ -352,94 +352,100 @@ Partial Public Class form_Encode360
 
             arrFFMpegOutput = processFFMpeg.StandardError.ReadToEnd.Split(vbCrLf)
             For Each strFFMpegOutputLine In arrFFMpegOutput
-                ' Example line: "Duration: 00:01:30.00, start: 0.000000, bitrate: 1500 kb/s".
-                ' After upper-casing and splitting on commas, this yields the duration
-                ' "00:01:30.00" and a bit rate of 1500.
-                If strFFMpegOutputLine.ToUpper.Contains("DURATION:") Then
-                    'Check for Duration strings 
-                    strFFMpegOutputLine = strFFMpegOutputLine.ToUpper
-                    strFFMpegOutputLine = strFFMpegOutputLine.Trim
-                    Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
+                ' A line that cannot be read, such as "bitrate: N/A", is logged and skipped; the
+                ' lines after it are still read.
+                Try
+                    ' Example line: "Duration: 00:01:30.00, start: 0.000000, bitrate: 1500 kb/s".
+                    ' After upper-casing and splitting on commas, this yields the duration
+                    ' "00:01:30.00" and a bit rate of 1500.
+                    If strFFMpegOutputLine.ToUpper.Contains("DURATION:") Then
+                        'Check for Duration strings 
+                        strFFMpegOutputLine = strFFMpegOutputLine.ToUpper
+                        strFFMpegOutputLine = strFFMpegOutputLine.Trim
+                        Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
 
-                    Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
-                    For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
-                        If arrFFMpegOutputLineSection.Contains("DURATION") Then
-                            strVideoDuration = arrFFMpegOutputLineSection.Replace("DURATION:", "")
-                            strVideoDuration = strVideoDuration.Trim
-                        End If
-                        If arrFFMpegOutputLineSection.Contains("BITRATE") Then
-                            intVideoBitRate = arrFFMpegOutputLineSection.Replace("BITRATE:", "").Replace("KB/S", "")
-                        End If
-                    Next
-                ElseIf strFFMpegOutputLine.ToUpper.Contains("STREAM #") And strFFMpegOutputLine.ToUpper.Contains("VIDEO") Then
-                    'Check For Video Stream
-                    boolVideoStream = True
-                    ' Cuts everything up to and including the first colon. Prefixing ":" moves
-                    ' that colon one place right, so the search that starts at its old index lands
-                    ' on it. Example: "Stream #0.0: Video: h264, yuv420p, 1280x720" becomes "
-                    ' VIDEO: H264, YUV420P, 1280X720".
-                    strFFMpegOutputLine = strFFMpegOutputLine.ToUpper.Substring((":" & strFFMpegOutputLine).IndexOf(":", strFFMpegOutputLine.IndexOf(":")))
-                    strFFMpegOutputLine = strFFMpegOutputLine.Trim
-                    Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
+                        Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
+                        For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
+                            If arrFFMpegOutputLineSection.Contains("DURATION") Then
+                                strVideoDuration = arrFFMpegOutputLineSection.Replace("DURATION:", "")
+                                strVideoDuration = strVideoDuration.Trim
+                            End If
+                            If arrFFMpegOutputLineSection.Contains("BITRATE") Then
+                                intVideoBitRate = arrFFMpegOutputLineSection.Replace("BITRATE:", "").Replace("KB/S", "")
+                            End If
+                        Next
+                    ElseIf strFFMpegOutputLine.ToUpper.Contains("STREAM #") And strFFMpegOutputLine.ToUpper.Contains("VIDEO") Then
+                        'Check For Video Stream
+                        boolVideoStream = True
+                        ' Cuts everything up to and including the first colon. Prefixing ":" moves
+                        ' that colon one place right, so the search that starts at its old index lands
+                        ' on it. Example: "Stream #0.0: Video: h264, yuv420p, 1280x720" becomes "
+                        ' VIDEO: H264, YUV420P, 1280X720".
+                        strFFMpegOutputLine = strFFMpegOutputLine.ToUpper.Substring((":" & strFFMpegOutputLine).IndexOf(":", strFFMpegOutputLine.IndexOf(":")))
+                        strFFMpegOutputLine = strFFMpegOutputLine.Trim
+                        Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
 
-                    Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
-                    For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
-                        If arrFFMpegOutputLineSection.Contains("VIDEO:") Then
-                            strVideoType = arrFFMpegOutputLineSection.Replace("VIDEO:", "")
-                            strVideoType = strVideoType.Trim
-                        End If
-                        If arrFFMpegOutputLineSection.Contains("YUV") Or arrFFMpegOutputLineSection.Contains("RGB") Then
-                            strVideoFormat = arrFFMpegOutputLineSection
-                            strVideoFormat = strVideoFormat.Trim
-                        End If
-                        ' Example: "1280X720" splits on "X" into a width of 1280 and a height of
-                        ' 720. Only a section whose first word is digits, X, digits is read, so an X
-                        ' elsewhere, as in a codec's name, is no resolution.
-                        If arrFFMpegOutputLineSection.Trim.Split(" ")(0) Like "#*X#*" Then
-                            arrVideoResolution = arrFFMpegOutputLineSection.Trim.Split(" ")(0).Split("X")
-                            intVideoWidth = arrVideoResolution(0).Trim
-                            intVideoHeight = arrVideoResolution(1).Trim
-                        End If
-                        ' Example: "29.97 FPS(R)" keeps "29.97".
-                        If arrFFMpegOutputLineSection.Contains("FPS(R)") Then
-                            strVideoFPS = arrFFMpegOutputLineSection.Replace("FPS(R)", "")
-                            strVideoFPS = strVideoFPS.Trim
-                        End If
-                        If arrFFMpegOutputLineSection.Contains("KB/S)") Then
-                            intVideoBitRate = arrFFMpegOutputLineSection.Replace("KB/S", "")
-                        End If
-                    Next
+                        Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
+                        For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
+                            If arrFFMpegOutputLineSection.Contains("VIDEO:") Then
+                                strVideoType = arrFFMpegOutputLineSection.Replace("VIDEO:", "")
+                                strVideoType = strVideoType.Trim
+                            End If
+                            If arrFFMpegOutputLineSection.Contains("YUV") Or arrFFMpegOutputLineSection.Contains("RGB") Then
+                                strVideoFormat = arrFFMpegOutputLineSection
+                                strVideoFormat = strVideoFormat.Trim
+                            End If
+                            ' Example: "1280X720" splits on "X" into a width of 1280 and a height of
+                            ' 720. Only a section whose first word is digits, X, digits is read, so an X
+                            ' elsewhere, as in a codec's name, is no resolution.
+                            If arrFFMpegOutputLineSection.Trim.Split(" ")(0) Like "#*X#*" Then
+                                arrVideoResolution = arrFFMpegOutputLineSection.Trim.Split(" ")(0).Split("X")
+                                intVideoWidth = arrVideoResolution(0).Trim
+                                intVideoHeight = arrVideoResolution(1).Trim
+                            End If
+                            ' Example: "29.97 FPS(R)" keeps "29.97".
+                            If arrFFMpegOutputLineSection.Contains("FPS(R)") Then
+                                strVideoFPS = arrFFMpegOutputLineSection.Replace("FPS(R)", "")
+                                strVideoFPS = strVideoFPS.Trim
+                            End If
+                            If arrFFMpegOutputLineSection.Contains("KB/S)") Then
+                                intVideoBitRate = arrFFMpegOutputLineSection.Replace("KB/S", "")
+                            End If
+                        Next
 
-                ElseIf strFFMpegOutputLine.ToUpper.Contains("STREAM #") And strFFMpegOutputLine.ToUpper.Contains("AUDIO") Then
-                    'Check For Audio Stream
-                    boolAudioStream = True
-                    ' This is the same cut as for the video line, so the first comma section
-                    ' starts with "AUDIO:".
-                    strFFMpegOutputLine = strFFMpegOutputLine.ToUpper.Substring((":" & strFFMpegOutputLine).IndexOf(":", strFFMpegOutputLine.IndexOf(":")))
-                    strFFMpegOutputLine = strFFMpegOutputLine.Trim
-                    Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
+                    ElseIf strFFMpegOutputLine.ToUpper.Contains("STREAM #") And strFFMpegOutputLine.ToUpper.Contains("AUDIO") Then
+                        'Check For Audio Stream
+                        boolAudioStream = True
+                        ' This is the same cut as for the video line, so the first comma section
+                        ' starts with "AUDIO:".
+                        strFFMpegOutputLine = strFFMpegOutputLine.ToUpper.Substring((":" & strFFMpegOutputLine).IndexOf(":", strFFMpegOutputLine.IndexOf(":")))
+                        strFFMpegOutputLine = strFFMpegOutputLine.Trim
+                        Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
 
-                    Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
-                    For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
-                        If arrFFMpegOutputLineSection.Contains("AUDIO:") Then
-                            strAudioType = arrFFMpegOutputLineSection.Replace("AUDIO: ", "")
-                            strAudioType = strAudioType.Trim
-                        End If
-                        If arrFFMpegOutputLineSection.Contains("HZ") Then
-                            ' Example: "48000 HZ" becomes 48000.
-                            intAudioHz = arrFFMpegOutputLineSection.Replace(" HZ", "")
-                        End If
-                        ' Only these four layouts are captured. Any other layout leaves
-                        ' strAudioChannels unchanged.
-                        If arrFFMpegOutputLineSection.Contains("MONO") Or arrFFMpegOutputLineSection.Contains("STEREO") Or arrFFMpegOutputLineSection.Contains("4:1") Or arrFFMpegOutputLineSection.Contains("5:1") Then
-                            strAudioChannels = arrFFMpegOutputLineSection
-                            strAudioChannels = strAudioChannels.Trim
-                        End If
-                        If arrFFMpegOutputLineSection.Contains("KB/S") Then
-                            intAudioBitRate = arrFFMpegOutputLineSection.Replace("KB/S", "")
-                        End If
-                    Next
-                End If
+                        Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
+                        For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
+                            If arrFFMpegOutputLineSection.Contains("AUDIO:") Then
+                                strAudioType = arrFFMpegOutputLineSection.Replace("AUDIO: ", "")
+                                strAudioType = strAudioType.Trim
+                            End If
+                            If arrFFMpegOutputLineSection.Contains("HZ") Then
+                                ' Example: "48000 HZ" becomes 48000.
+                                intAudioHz = arrFFMpegOutputLineSection.Replace(" HZ", "")
+                            End If
+                            ' Only these four layouts are captured. Any other layout leaves
+                            ' strAudioChannels unchanged.
+                            If arrFFMpegOutputLineSection.Contains("MONO") Or arrFFMpegOutputLineSection.Contains("STEREO") Or arrFFMpegOutputLineSection.Contains("4:1") Or arrFFMpegOutputLineSection.Contains("5:1") Then
+                                strAudioChannels = arrFFMpegOutputLineSection
+                                strAudioChannels = strAudioChannels.Trim
+                            End If
+                            If arrFFMpegOutputLineSection.Contains("KB/S") Then
+                                intAudioBitRate = arrFFMpegOutputLineSection.Replace("KB/S", "")
+                            End If
+                        Next
+                    End If
+                Catch ex As Exception
+                    Call subLogDebugInfo("[ERROR] " & computerCodePath & ": " & ex.Message, True)
+                End Try
 
             Next
 

@@ -332,7 +332,6 @@ Partial Public Class form_Encode360
                 End If
                 Call subLogDebugInfo("[INFO] " & computerCodePath & ": Execute: " & .StartInfo.FileName & " " & .StartInfo.Arguments, False)
                 .Start()
-                .WaitForExit()
             End With
 
         Catch ex As Exception
@@ -351,6 +350,10 @@ Partial Public Class form_Encode360
         Try
 
             arrFFMpegOutput = processFFMpeg.StandardError.ReadToEnd.Split(vbCrLf)
+            ' FFmpeg is waited for once its output has been read, since it cannot end while the
+            ' pipe it writes to is full. Close then releases the process's handles.
+            processFFMpeg.WaitForExit()
+            processFFMpeg.Close()
             For Each strFFMpegOutputLine In arrFFMpegOutput
                 ' A line that cannot be read, such as "bitrate: N/A", is logged and skipped; the
                 ' lines after it are still read.

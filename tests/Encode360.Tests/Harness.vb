@@ -117,12 +117,12 @@ Module Harness
         Return form
     End Function
 
-    ''' <summary>Makes (once) a clip in the work folder: ffmpeg's test pattern, and a tone when channels > 0.</summary>
-    Public Function Clip(ByVal name As String, ByVal size As String, ByVal rate As String, ByVal channels As Integer, Optional ByVal seconds As Integer = 2) As String
+    ''' <summary>Makes (once) a clip in the work folder: ffmpeg's test pattern in the given codec, and a tone when channels > 0.</summary>
+    Public Function Clip(ByVal name As String, ByVal size As String, ByVal rate As String, ByVal channels As Integer, Optional ByVal seconds As Integer = 2, Optional ByVal codec As String = "mpeg4") As String
         Dim file As String = Path.Combine(Work, name)
         If Not IO.File.Exists(file) Then
             Dim audio As String = If(channels > 0, " -f lavfi -i sine=sample_rate=44100 -ac " & channels & " -c:a ac3", "")
-            Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=" & size & ":rate=" & rate & audio & " -t " & seconds & " -c:v mpeg4 -shortest """ & file & """")
+            Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=" & size & ":rate=" & rate & audio & " -t " & seconds & " -c:v " & codec & " -shortest """ & file & """")
         End If
         Return file
     End Function

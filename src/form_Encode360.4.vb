@@ -33,7 +33,7 @@ Partial Public Class form_Encode360
 
             ' The output goes next to the source with the extension replaced by ".WMV". Example:
             ' C:\Video\clip.avi becomes C:\Video\clip.WMV.
-            strOutputFileName = (My.Computer.FileSystem.GetFileInfo(strInputFileName).FullName).Replace(My.Computer.FileSystem.GetFileInfo(strInputFileName).Extension, Nothing) & ".WMV"
+            strOutputFileName = IO.Path.ChangeExtension(My.Computer.FileSystem.GetFileInfo(strInputFileName).FullName, ".WMV")
 
             Try
 
@@ -166,7 +166,7 @@ Partial Public Class form_Encode360
                 asxInfo.wmeProfile = funcEncodeCreateProfile(wmeEncParams)
                 asxInfo.drmProfile = "None"
                 ' The title is the file name without its folder or extension.
-                asxInfo.title = My.Computer.FileSystem.GetFileInfo(strInputFileName).Name.Replace(My.Computer.FileSystem.GetFileInfo(strInputFileName).Extension, Nothing)
+                asxInfo.title = IO.Path.GetFileNameWithoutExtension(strInputFileName)
                 asxInfo.description = "Created with " & strAppTitle
                 asxInfo.author = strAppTitle
                 asxInfo.copyright = ""
@@ -288,7 +288,7 @@ Partial Public Class form_Encode360
                         ' The script is named after the source's file name without its folder, so
                         ' it is written relative to the current directory. It is deleted again
                         ' once FFmpeg has run.
-                        strAviSynthFile = My.Computer.FileSystem.GetFileInfo(file).Name.Replace(My.Computer.FileSystem.GetFileInfo(file).Extension, Nothing) & ".AVS"
+                        strAviSynthFile = IO.Path.GetFileNameWithoutExtension(file) & ".AVS"
                         Dim writerAve As IO.TextWriter = My.Computer.FileSystem.OpenTextFileWriter(strAviSynthFile, False)
                         ' The script only opens the source through DirectShowSource, so FFmpeg
                         ' reads the file by way of AviSynth.

@@ -109,14 +109,23 @@ Public Class EncodeTests
     End Sub
 
     <Fact>
-    Public Sub AutoWithAFileEncodesItWithoutAClick()
+    Public Sub AutoWithFilesEncodesThemWithoutAClick()
         Dim source As String = Path.Combine(Work, "auto.avi")
         File.Copy(Clip("clip.avi", "320x240", "25", 2), source, True)
-        OnUi(Sub()
-                 Dim form As form_Encode360 = ShowMainForm("/AUTO", source)
-                 Assert.Equal("Encoding Finished", form.toolStripLabel_Status.Text)
-             End Sub)
+        ' A file with no extension, named like one and given by its name in the current folder.
+        File.Copy(Clip("clip.avi", "320x240", "25", 2), Path.Combine(Work, "MKV"), True)
+        Dim folder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Work
+        Try
+            OnUi(Sub()
+                     Dim form As form_Encode360 = ShowMainForm("/AUTO", "MKV", source)
+                     Assert.Equal("Encoding Finished", form.toolStripLabel_Status.Text)
+                 End Sub)
+        Finally
+            Environment.CurrentDirectory = folder
+        End Try
         Assert.True(File.Exists(Output(source)))
+        Assert.True(File.Exists(Path.Combine(Work, "MKV.WMV")))
     End Sub
 
     <Fact>

@@ -178,16 +178,16 @@ Partial Public Class form_Encode360
                 asxInfo.preProc = WMEncoderLib.WMENC_VIDEO_OPTIMIZATION.WMENC_VIDEO_STANDARD
                 asxInfo.twoPass = False
 
+                ' boolStartNext is cleared before the encoder starts. Without this, a True left over
+                ' from the previous file would end the wait below at once; cleared after the start,
+                ' it would undo an encoder that has already stopped during the DoEvents below.
+                boolStartNext = False
                 Dim boolStart As Boolean = funcEncodeFile(asxInfo)
 
                 toolStripLabel_Status.Text = "Initialising Encoder..."
                 Application.DoEvents()
 
-                ' boolStartNext is cleared only once the encoder has started. Without this, a True
-                ' left over from the previous file would end the wait below at once.
-                If boolStart = True Then
-                    boolStartNext = False
-                Else
+                If boolStart = False Then
                     Throw New System.Exception("funcEncodeFile failed, but threw no exception. How rude!")
                 End If
 

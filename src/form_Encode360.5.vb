@@ -46,8 +46,8 @@ Partial Public Class form_Encode360
                 wmeProfile.ContentType = 16
                 wmeProfile.VBRMode(WMENC_SOURCE_TYPE.WMENC_VIDEO, 0) = structEncodeInfo.wmeVideoBitRateMode
             Else
-                ' With neither stream present, the catch below returns a profile that has only
-                ' been cleared and named.
+                ' With neither stream present, the catch below passes the error on, and the file
+                ' fails.
                 Throw New Exception("No Audio or Video stream detected")
             End If
             ' One audience at index 0 carries every codec setting below, which is why each
@@ -69,8 +69,8 @@ Partial Public Class form_Encode360
                 audienceObject.VideoCodec(0) = vidCodecIndex
                 audienceObject.VideoWidth(0) = structEncodeInfo.intVideoWidth
                 audienceObject.VideoHeight(0) = structEncodeInfo.intVideoHeight
-                ' CInt throws on a non-numeric frame rate. The catch then returns the profile with
-                ' the video settings only partly applied.
+                ' CInt throws on a non-numeric frame rate. The catch then passes the error on, so
+                ' no profile with the video settings only partly applied is used.
                 audienceObject.VideoFPS(0) = CInt(structEncodeInfo.strVideoFPS)
                 audienceObject.VideoBufferSize(0) = 5000
                 audienceObject.VideoCompressionQuality(0) = structEncodeInfo.intVideoQuality
@@ -78,7 +78,7 @@ Partial Public Class form_Encode360
             End If
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & stralias & ": " & exceptionError.Message, True)
-            Return wmeProfile
+            Throw
         End Try
         ' RETURN VALUE FROM FUNCTION
         Return wmeProfile
@@ -204,6 +204,7 @@ Partial Public Class form_Encode360
             End Select
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
@@ -215,6 +216,7 @@ Partial Public Class form_Encode360
             wmeSourceGroupCollection.Active = wmeSourceGroup
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
@@ -231,6 +233,7 @@ Partial Public Class form_Encode360
             If structEncodeInfo.copyright <> "" Then wmeDisplayInfo.Copyright() = structEncodeInfo.copyright
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
@@ -251,6 +254,7 @@ Partial Public Class form_Encode360
             End Select
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
@@ -264,6 +268,7 @@ Partial Public Class form_Encode360
             End Select
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
@@ -329,6 +334,7 @@ Partial Public Class form_Encode360
             End Select
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
@@ -340,6 +346,7 @@ Partial Public Class form_Encode360
             wmeFile.LocalFileName = structEncodeInfo.destination
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
@@ -355,8 +362,7 @@ Partial Public Class form_Encode360
             End If
         Catch exceptionError As Exception
             subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
-            ' This failure path and the final cancel branch are the only places that remove the
-            ' source group added above.
+            ' Like every failure path after the source group was added, this one removes it again.
             Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function

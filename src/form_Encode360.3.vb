@@ -203,7 +203,7 @@ Partial Public Class form_Encode360
     ''' <summary>
     ''' Must run before the encode and be paired with subEncodeRegistryCleanup. The current values
     ''' are saved first, because the writes below overwrite them. A value that is missing is saved
-    ''' as empty, and cleanup then leaves the run's setting in place.
+    ''' as empty, and cleanup then deletes the run's value again.
     ''' </summary>
     Private Sub subEncodeRegistrySetup()
         Const strFuncName As String = "Support/subEncodeRegistrySetup"
@@ -272,7 +272,7 @@ Partial Public Class form_Encode360
 
     ''' <summary>
     ''' Saved strings are written back as DWord, so a saved "63" is restored as the number 63.
-    ''' Values that were saved as empty are skipped.
+    ''' Values that were saved as empty were missing before the run, so they are deleted again.
     ''' </summary>
     Private Sub subEncodeRegistryCleanup()
         Const strFuncName As String = "Support/subEncodeRegistryCleanup"
@@ -283,21 +283,28 @@ Partial Public Class form_Encode360
             ' Reset Registry to original values if necessary
             If strFFDShowMP3PreserveKey <> "" Then My.Computer.Registry.SetValue( _
                  "HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\GNU\ffdshow_audio", "mp3", _
-                 strFFDShowMP3PreserveKey, Microsoft.Win32.RegistryValueKind.DWord)
+                 strFFDShowMP3PreserveKey, Microsoft.Win32.RegistryValueKind.DWord) _
+                 Else My.Computer.Registry.CurrentUser.OpenSubKey( _
+                 strRegistryArchitecturePath & "\GNU\ffdshow_audio", True)?.DeleteValue("mp3", False)
             ' This test mirrors the one in setup. If the checkbox were cleared in between, the
             ' subtitle values would stay as the run left them.
             If Me.checkBox_EncodeSubtitles.Checked Then
                 If strFFDShowIsSubtitlesPreserveKey <> "" Then My.Computer.Registry.SetValue( _
                      "HKEY_CURRENT_USER\" & strRegistryArchitecturePath & _
                      "\GNU\ffdshow\default", "isSubtitles", strFFDShowIsSubtitlesPreserveKey, _
-                     Microsoft.Win32.RegistryValueKind.DWord)
+                     Microsoft.Win32.RegistryValueKind.DWord) _
+                     Else My.Computer.Registry.CurrentUser.OpenSubKey( _
+                     strRegistryArchitecturePath & "\GNU\ffdshow\default", True)?.DeleteValue("isSubtitles", False)
                 If strFFDShowSubAutoFlnmPreserveKey <> "" Then My.Computer.Registry.SetValue( _
                       "HKEY_CURRENT_USER\" & strRegistryArchitecturePath & _
                       "\GNU\ffdshow\default", "subAutoFlnm", _
-                      strFFDShowSubAutoFlnmPreserveKey, Microsoft.Win32.RegistryValueKind.DWord)
+                      strFFDShowSubAutoFlnmPreserveKey, Microsoft.Win32.RegistryValueKind.DWord) _
+                      Else My.Computer.Registry.CurrentUser.OpenSubKey( _
+                      strRegistryArchitecturePath & "\GNU\ffdshow\default", True)?.DeleteValue("subAutoFlnm", False)
             End If
 
-            If strAC3FilterOutputMaskPreserveKey <> "" Then My.Computer.Registry.SetValue("HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\AC3Filter\preset\Default", "mask", strAC3FilterOutputMaskPreserveKey, Microsoft.Win32.RegistryValueKind.DWord)
+            If strAC3FilterOutputMaskPreserveKey <> "" Then My.Computer.Registry.SetValue("HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\AC3Filter\preset\Default", "mask", strAC3FilterOutputMaskPreserveKey, Microsoft.Win32.RegistryValueKind.DWord) _
+                 Else My.Computer.Registry.CurrentUser.OpenSubKey(strRegistryArchitecturePath & "\AC3Filter\preset\Default", True)?.DeleteValue("mask", False)
         Catch ex As Exception
             subLogDebugInfo("[ERROR] " & strFuncName & ": " & ex.Message, True)
         End Try

@@ -222,6 +222,9 @@ Partial Public Class form_Encode360
             Catch ex As Exception
 
                 Call subLogDebugInfo("[ERROR] " & computerCodePath & ": " & ex.Message, True)
+                ' A file that failed before its encoder stopped still holds the run's filter
+                ' settings; they are undone here, before the next file saves them as the user's.
+                Call subEncodeRegistryCleanup()
 
                 ' Stop ends the whole batch here, so boolBatchComplete stays False. Any other
                 ' failure only marks this file, and the loop goes on to the next one.

@@ -132,6 +132,7 @@ Public Class EncodeTests
     Public Sub AnUnknownChannelLayoutFailsOnlyItsFileAndTheCodecsFollowTheChoices()
         Dim three As String = Clip("three.avi", "320x240", "25", 3)
         Dim six As String = Clip("six.avi", "320x240", "25", 6)
+        Registry.SetValue(Ac3Filter, "mask", 7, RegistryValueKind.DWord)
         OnUi(Sub()
                  ' No channel layout has been read in this run yet.
                  module_Globals.strAudioChannels = Nothing
@@ -147,5 +148,7 @@ Public Class EncodeTests
              End Sub)
         Assert.False(File.Exists(Output(three)))
         Assert.True(File.Exists(Output(six)))
+        ' The failed file's filter settings were undone before the next file saved them.
+        Assert.Equal(7, Registry.GetValue(Ac3Filter, "mask", ""))
     End Sub
 End Class

@@ -17,8 +17,8 @@ Partial Public Class form_Encode360
     Private Function funcEncodeCreateProfile(ByVal structEncodeInfo As profileInfo) As IWMEncProfile2
         '***	THIS FUNCTION CREATES A CUSTOM ENCODING PROFILE
         ' DECLARE FUNCTION-LEVEL VARIABLES
-        Const stralias = "Support/funcEncodeCreateProfile"
-        subLogDebugInfo("[INFO] " & stralias & ": Event Raised", False)
+        Const strFunctionName As String = "Support/funcEncodeCreateProfile"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
         Dim audienceObject As IWMEncAudienceObj
         Dim audCodecIndex As Integer
         Dim audCodecName As String
@@ -77,7 +77,7 @@ Partial Public Class form_Encode360
                 audienceObject.VideoKeyFrameDistance(0) = 10000
             End If
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & stralias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Throw
         End Try
         ' RETURN VALUE FROM FUNCTION
@@ -91,8 +91,8 @@ Partial Public Class form_Encode360
     Private Function funcEncodeFile(ByVal structEncodeInfo As encodeInfo) As Boolean
         '***	THIS FUNCTION ENCODES A FILE
         ' DECLARE FUNCTION-LEVEL VARIABLES
-        Dim strAlias As String = "Encode/funcEncodeFile"
-        subLogDebugInfo("[INFO] " & strAlias & ": Event Raised", False)
+        Dim strFunctionName As String = "Encode/funcEncodeFile"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
         Dim boolCancel As Boolean
         Dim intProfileContentType As Integer
         Dim sourceDuration As Integer
@@ -111,18 +111,18 @@ Partial Public Class form_Encode360
         ' SET DEFAULT VALUES
         boolCancel = False
         ' RESET THE WMENCODER OBJECT
-        strAlias = "Encode/funcEncodeFile/ResetProfile"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/ResetProfile"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             objWMEncoder.Reset()
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             boolCancel = True
             Exit Function
         End Try
         ' LOAD THE DRM PROFILE
-        strAlias = "Encode/funcEncodeFile/ConfigureDRMProfile"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/ConfigureDRMProfile"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Dim wmeDRMContentAuthor As IWMDRMContentAuthor
         Dim wmeDRMProfileCollection As IWMDRMProfileCollection
         Dim wmeDRMProfile As IWMDRMProfile
@@ -149,39 +149,39 @@ Partial Public Class form_Encode360
                 wmeDRMProfileCustomData = Nothing
             End If
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             boolCancel = True
             Exit Function
         End Try
         ' LOAD PROFILE
-        strAlias = "Encode/funcEncodeFile/LoadProfile"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/LoadProfile"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         wmeProfile = structEncodeInfo.wmeProfile
         Try
             intProfileContentType = wmeProfile.ContentType
             source2PassInt = CInt(wmeProfile.VBRMode(WMENC_SOURCE_TYPE.WMENC_AUDIO, 0))
             video2PassInt = CInt(wmeProfile.VBRMode(WMENC_SOURCE_TYPE.WMENC_VIDEO, 0))
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             boolCancel = True
             Exit Function
         End Try
         ' INITIALIZE SOURCEGROUP AND SOURCEGROUPCOLLECTION
-        strAlias = "Encode/funcEncodeFile/InitSourceGroup"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/InitSourceGroup"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             ' boolSourceGroupCollection records that this group was added, so
             ' subRemoveSourceGroupCollection removes it at most once.
             wmeSourceGroup = wmeSourceGroupCollection.Add("BatchEncode")
             boolSourceGroupCollection = True
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             boolCancel = True
             Exit Function
         End Try
         ' INITIALIZE AUDIO AND/OR VIDEO SOURCE
-        strAlias = "Encode/funcEncodeFile/InitAudioVideoSource"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/InitAudioVideoSource"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             ' Only the sources for the profile's content type are created. For type 1
             ' wmeVideoSource stays Nothing; for type 16 wmeSource stays Nothing.
@@ -203,26 +203,26 @@ Partial Public Class form_Encode360
                     Err.Raise(-2147155969, , "BatchEncode does not support this type of Profile", , )
             End Select
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
         ' INITIALIZE SOURCEGROUPCOLLECTION WITH PROFILE
-        strAlias = "Encode/funcEncodeFile/InitSourceGroupCollection"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/InitSourceGroupCollection"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             wmeSourceGroup.Profile = wmeProfile
             wmeSourceGroupCollection.Active = wmeSourceGroup
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
         ' TRANSFER ENCODE INFORMATION
-        strAlias = "Encode/funcEncodeFile/ConfigureFileAttributes"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/ConfigureFileAttributes"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         wmeDisplayInfo = objWMEncoder.DisplayInfo
         Try
             ' Empty fields are skipped, leaving that display attribute as the encoder holds it
@@ -232,14 +232,14 @@ Partial Public Class form_Encode360
             If structEncodeInfo.author <> "" Then wmeDisplayInfo.Author() = structEncodeInfo.author
             If structEncodeInfo.copyright <> "" Then wmeDisplayInfo.Copyright() = structEncodeInfo.copyright
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
         ' APPLY CROPPING SPECIFIED IN ENCODE INFO
-        strAlias = "Encode/funcEncodeFile/ConfigureCropping"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/ConfigureCropping"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             Select Case intProfileContentType
                 ' Only content types 16 and 17 have a video source. Touching wmeVideoSource for
@@ -253,28 +253,28 @@ Partial Public Class form_Encode360
                     End If
             End Select
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
         ' APPLY VIDEO OPTIMISATION PER SPECIFIED IN ENCODE INFO
-        strAlias = "Encode/funcEncodeFile/ConfigureVideoOptimisation"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/ConfigureVideoOptimisation"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             Select Case intProfileContentType
                 Case 16, 17
                     wmeVideoSource.Optimization = structEncodeInfo.preProc
             End Select
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
         ' CONFIGURE AUDIO AND/OR VIDEO PASSES
-        strAlias = "Encode/funcEncodeFile/ConfigureAudioVideoPasses"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/ConfigureAudioVideoPasses"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             Select Case intProfileContentType
                 Case 1
@@ -333,26 +333,26 @@ Partial Public Class form_Encode360
                     Throw New Exception("Unsupported Profile")
             End Select
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
         ' CONFIGURE OUTPUT FILE
-        strAlias = "Encode/funcEncodeFile/ConfigureOutputFile"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/ConfigureOutputFile"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         wmeFile = objWMEncoder.File
         Try
             wmeFile.LocalFileName = structEncodeInfo.destination
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Call subRemoveSourceGroupCollection()
             boolCancel = True
             Exit Function
         End Try
         ' PREPARE ENCODER
-        strAlias = "Encode/funcEncodeFile/EncoderPrepare"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/EncoderPrepare"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         audioDuration = 0
         videoDuration = 0
         Try
@@ -361,7 +361,7 @@ Partial Public Class form_Encode360
                 objWMEncoder.PrepareToEncode(True)
             End If
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             ' Like every failure path after the source group was added, this one removes it again.
             Call subRemoveSourceGroupCollection()
             boolCancel = True
@@ -373,12 +373,12 @@ Partial Public Class form_Encode360
             ' CInt rounds to nearest, so 125400 becomes 125.
             audioDuration = CInt(wmeSource.Duration() / 1000)
         Catch exceptionError As Exception
-            subLogDebugInfo("[WARNING] " & strAlias & ": " & exceptionError.Message, False)
+            subLogDebugInfo("[WARNING] " & strFunctionName & ": " & exceptionError.Message, False)
         End Try
         Try
             videoDuration = CInt(wmeVideoSource.Duration() / 1000)
         Catch exceptionError As Exception
-            subLogDebugInfo("[WARNING] " & strAlias & ": " & exceptionError.Message, False)
+            subLogDebugInfo("[WARNING] " & strFunctionName & ": " & exceptionError.Message, False)
         End Try
         ' A zero duration means the stream is absent or unreadable, so the other value is used.
         ' When both are present the longer one wins, e.g. audio 120 and video 118 give 120.
@@ -395,26 +395,26 @@ Partial Public Class form_Encode360
         End If
         intSourceDuration = sourceDuration
         ' ENCODING THE FILE
-        strAlias = "Encode/funcEncodeFile/EncoderStart"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/EncoderStart"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             ' When boolEncodingContinue is False the encoder is not started, yet the timer is
             ' still enabled and the function returns True.
             If boolEncodingContinue = True And boolCancel = False Then objWMEncoder.Start()
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             ' No Exit Function here: a failed Start falls through to the cancel branch, which
             ' removes the source group and returns False.
             boolCancel = True
         End Try
-        strAlias = "Encode/funcEncodeFile/EncoderTimer"
-        subLogDebugInfo("[INFO] " & strAlias & ": Action Called", False)
+        strFunctionName = "Encode/funcEncodeFile/EncoderTimer"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             ' The timer drives subReportPercentComplete, which relies on intSourceDuration set
             ' above.
             If boolCancel = False Then Me.timerPercentComplete.Enabled = True
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
         End Try
         ' CATCH ANY CANCEL EVENTS
         If boolCancel = False Then
@@ -437,8 +437,8 @@ Partial Public Class form_Encode360
 
     Private Sub subRemoveSourceGroupCollection()
         ' REMOVES THE SOURCEGROUPCOLLECTION FROM THE WMENCODER OBJECT
-        Dim strAlias As String = "Encode/subRemoveSourceGroupCollection"
-        subLogDebugInfo("[INFO] " & strAlias & ": Event Raised", False)
+        Dim strFunctionName As String = "Encode/subRemoveSourceGroupCollection"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
         Try
             If boolSourceGroupCollection = True Then
                 ' Removes index 0, so this relies on the "BatchEncode" group being the first and
@@ -447,7 +447,7 @@ Partial Public Class form_Encode360
                 boolSourceGroupCollection = False
             End If
         Catch exceptionError As Exception
-            subLogDebugInfo("[ERROR] " & strAlias & ": " & exceptionError.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & exceptionError.Message, True)
             Exit Sub
         End Try
     End Sub
@@ -458,8 +458,8 @@ Partial Public Class form_Encode360
     ''' </summary>
     Private Function funcGetAudioCodecIndex(ByVal strAudioCodec) As Object
         ' SET AUDIO CODEC
-        Const strAlias = "Support/funcGetAudioCodecIndex"
-        subLogDebugInfo("[INFO] " & strAlias & ": Event Raised", False)
+        Const strFunctionName As String = "Support/funcGetAudioCodecIndex"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
         Dim audCodecFourCC As Object
         Select Case strAudioCodec
             Case WMASTD
@@ -485,8 +485,8 @@ Partial Public Class form_Encode360
     ''' </summary>
     Private Function funcGetVideoCodecIndex(ByVal strVideoCodec) As Object
         ' SET VIDEO CODEC
-        Const strAlias = "Support/funcGetVideoCodecIndex"
-        subLogDebugInfo("[INFO] " & strAlias & ": Event Raised", False)
+        Const strFunctionName As String = "Support/funcGetVideoCodecIndex"
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
         Dim vidCodecFourCC As Object
         Select Case strVideoCodec
             Case WMV7

@@ -16,11 +16,11 @@ Partial Public Class form_Encode360
         ' does not set, such as the video fields of an audio-only file, keep the previous file's
         ' values.
         Dim asxInfo As New encodeInfo '[module_Globals]
-        Dim computerCodePath As String = "Support/subEncodeProcessFiles"
+        Dim strFunctionName As String = "Support/subEncodeProcessFiles"
 
         Dim wmaOutputFormat As String
 
-        Call subLogDebugInfo("[INFO] " & computerCodePath & ": Event Raised", False)
+        Call subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         boolBatchComplete = False
         boolStopButtonPressed = False
@@ -146,20 +146,20 @@ Partial Public Class form_Encode360
 
                 End If
 
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": VideoBitRate: " & wmeEncParams.intVideoBitRate.ToString(), False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": VideoBitRateMode: " & wmeEncParams.wmeVideoBitRateMode, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": VideoQuality: " & wmeEncParams.intVideoQuality, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": VideoFPS: " & wmeEncParams.strVideoFPS, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": VideoHeight: " & wmeEncParams.intVideoHeight, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": VideoWidth: " & wmeEncParams.intVideoWidth, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": VideoCodec: " & wmeEncParams.strVideoCodec, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": AudioBitRate: " & wmeEncParams.intAudioBitRate, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": AudioBitRateMode: " & wmeEncParams.wmeAudioBitRateMode, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": AudioBPS: " & wmeEncParams.intAudioBPS, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": AudioHz: " & wmeEncParams.intAudioHz, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": AudioQuality: " & wmeEncParams.intAudioQuality, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": AudioChannels: " & wmeEncParams.strAudioChannels, False)
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": AudioCodec: " & wmeEncParams.strAudioCodec, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoBitRate: " & wmeEncParams.intVideoBitRate.ToString(), False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoBitRateMode: " & wmeEncParams.wmeVideoBitRateMode, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoQuality: " & wmeEncParams.intVideoQuality, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoFPS: " & wmeEncParams.strVideoFPS, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoHeight: " & wmeEncParams.intVideoHeight, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoWidth: " & wmeEncParams.intVideoWidth, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoCodec: " & wmeEncParams.strVideoCodec, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioBitRate: " & wmeEncParams.intAudioBitRate, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioBitRateMode: " & wmeEncParams.wmeAudioBitRateMode, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioBPS: " & wmeEncParams.intAudioBPS, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioHz: " & wmeEncParams.intAudioHz, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioQuality: " & wmeEncParams.intAudioQuality, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioChannels: " & wmeEncParams.strAudioChannels, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioCodec: " & wmeEncParams.strAudioCodec, False)
 
                 asxInfo.source = strInputFileName
                 asxInfo.destination = strOutputFileName
@@ -191,7 +191,7 @@ Partial Public Class form_Encode360
                     Throw New System.Exception("funcEncodeFile failed, but threw no exception. How rude!")
                 End If
 
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": Start Encode", False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": Start Encode", False)
 
                 ' Polls once a second until boolStartNext turns True. DoEvents keeps the form
                 ' processing its messages meanwhile, so the Stop button and other handlers still
@@ -210,18 +210,18 @@ Partial Public Class form_Encode360
                 ' move throws, the file counts as failed and the source is not moved.
                 If checkBox_MoveEncodedFiles.Checked Then
                     My.Computer.FileSystem.MoveFile(strOutputFileName, textBox_MoveEncodedFiles.Text & "\" & My.Computer.FileSystem.GetFileInfo(strOutputFileName).Name)
-                    Call subLogDebugInfo("[INFO] " & computerCodePath & ": Move Encoded File: " & strOutputFileName & " > " & textBox_MoveEncodedFiles.Text & "\" & My.Computer.FileSystem.GetFileInfo(strOutputFileName).Name, False)
+                    Call subLogDebugInfo("[INFO] " & strFunctionName & ": Move Encoded File: " & strOutputFileName & " > " & textBox_MoveEncodedFiles.Text & "\" & My.Computer.FileSystem.GetFileInfo(strOutputFileName).Name, False)
                 End If
 
                 If checkBox_MoveProcessedFiles.Checked Then
                     My.Computer.FileSystem.MoveFile(strInputFileName, textBox_MoveProcessedFiles.Text & "\" & My.Computer.FileSystem.GetFileInfo(strInputFileName).Name)
-                    Call subLogDebugInfo("[INFO] " & computerCodePath & ": Move Processed File: " & strInputFileName & " > " & textBox_MoveEncodedFiles.Text & "\" & textBox_MoveProcessedFiles.Text & "\" & My.Computer.FileSystem.GetFileInfo(strInputFileName).Name, False)
+                    Call subLogDebugInfo("[INFO] " & strFunctionName & ": Move Processed File: " & strInputFileName & " > " & textBox_MoveEncodedFiles.Text & "\" & textBox_MoveProcessedFiles.Text & "\" & My.Computer.FileSystem.GetFileInfo(strInputFileName).Name, False)
                 End If
 
 
             Catch ex As Exception
 
-                Call subLogDebugInfo("[ERROR] " & computerCodePath & ": " & ex.Message, True)
+                Call subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
                 ' A file that failed before its encoder stopped still holds the run's filter
                 ' settings; they are undone here, before the next file saves them as the user's.
                 Call subEncodeRegistryCleanup()
@@ -255,13 +255,13 @@ Partial Public Class form_Encode360
         '*********************************************************************
         'Local Variable Declarations
         '*********************************************************************
-        Dim computerCodePath As String = "Support/subDetermineFileProperties"
+        Dim strFunctionName As String = "Support/subDetermineFileProperties"
         Dim arrFFMpegOutput As String()
         Dim processFFMpeg As Process
         Dim strFFMpegOutputLine As String
         Dim strAviSynthFile As String = Nothing
 
-        Call subLogDebugInfo("[INFO] " & computerCodePath & ": Event Raised", False)
+        Call subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         ' Only the two stream flags are reset for each file. The other stream fields keep the last
         ' file's values unless this file's FFmpeg output sets them again.
@@ -274,8 +274,8 @@ Partial Public Class form_Encode360
         'Make temporary AviSynth File
         If boolUseAviSynth Then
 
-            computerCodePath = "Support/subDetermineFileProperties/UseAviSynthAVSBuild"
-            Call subLogDebugInfo("[INFO] " & computerCodePath & ": Action Called", False)
+            strFunctionName = "Support/subDetermineFileProperties/UseAviSynthAVSBuild"
+            Call subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
 
             Try
 
@@ -302,7 +302,7 @@ Partial Public Class form_Encode360
 
             Catch ex As Exception
 
-                Call subLogDebugInfo("[ERROR] " & computerCodePath & ": " & ex.Message, True)
+                Call subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
 
                 ' Leaving here skips FFmpeg. Both stream flags stay False and the property labels
                 ' are not updated.
@@ -313,8 +313,8 @@ Partial Public Class form_Encode360
         End If
 
         'Run FFMpeg
-        computerCodePath = "Support/subDetermineFileProperties/ExecuteFFMpeg"
-        Call subLogDebugInfo("[INFO] " & computerCodePath & ": Action Called", False)
+        strFunctionName = "Support/subDetermineFileProperties/ExecuteFFMpeg"
+        Call subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
 
         processFFMpeg = New Process
 
@@ -333,18 +333,18 @@ Partial Public Class form_Encode360
                 Else
                     .StartInfo.Arguments = "-i """ & file & """"
                 End If
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": Execute: " & .StartInfo.FileName & " " & .StartInfo.Arguments, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": Execute: " & .StartInfo.FileName & " " & .StartInfo.Arguments, False)
                 .Start()
             End With
 
         Catch ex As Exception
 
-            Call subLogDebugInfo("[ERROR] " & computerCodePath & ": " & ex.Message, True)
+            Call subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
 
         End Try
 
-        computerCodePath = "Support/subDetermineFileProperties/ProcessFFMpeg"
-        Call subLogDebugInfo("[INFO] " & computerCodePath & ": Action Called", False)
+        strFunctionName = "Support/subDetermineFileProperties/ProcessFFMpeg"
+        Call subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
 
         ' Process FFMPEG output to grab file information e.g. Audio Bitrate etc
         arrFFMpegOutput = Nothing
@@ -368,7 +368,7 @@ Partial Public Class form_Encode360
                         'Check for Duration strings 
                         strFFMpegOutputLine = strFFMpegOutputLine.ToUpper
                         strFFMpegOutputLine = strFFMpegOutputLine.Trim
-                        Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
+                        Call subLogDebugInfo("[INFO] " & strFunctionName & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
 
                         Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
                         For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
@@ -389,7 +389,7 @@ Partial Public Class form_Encode360
                         ' VIDEO: H264, YUV420P, 1280X720".
                         strFFMpegOutputLine = strFFMpegOutputLine.ToUpper.Substring((":" & strFFMpegOutputLine).IndexOf(":", strFFMpegOutputLine.IndexOf(":")))
                         strFFMpegOutputLine = strFFMpegOutputLine.Trim
-                        Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
+                        Call subLogDebugInfo("[INFO] " & strFunctionName & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
 
                         Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
                         For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
@@ -426,7 +426,7 @@ Partial Public Class form_Encode360
                         ' starts with "AUDIO:".
                         strFFMpegOutputLine = strFFMpegOutputLine.ToUpper.Substring((":" & strFFMpegOutputLine).IndexOf(":", strFFMpegOutputLine.IndexOf(":")))
                         strFFMpegOutputLine = strFFMpegOutputLine.Trim
-                        Call subLogDebugInfo("[INFO] " & computerCodePath & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
+                        Call subLogDebugInfo("[INFO] " & strFunctionName & ": FFMpeg Output Line: " & strFFMpegOutputLine, False)
 
                         Dim arrFFMpegOutputLine As String() = strFFMpegOutputLine.ToUpper.Split(",")
                         For Each arrFFMpegOutputLineSection As String In arrFFMpegOutputLine
@@ -450,22 +450,22 @@ Partial Public Class form_Encode360
                         Next
                     End If
                 Catch ex As Exception
-                    Call subLogDebugInfo("[ERROR] " & computerCodePath & ": " & ex.Message, True)
+                    Call subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
                 End Try
 
             Next
 
         Catch ex As Exception
 
-            Call subLogDebugInfo("[ERROR] " & computerCodePath & ": " & ex.Message, True)
+            Call subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
 
         End Try
 
         ' Only a script made above is deleted; an input that is itself a script is the user's own.
         If boolUseAviSynth And strAviSynthFile <> file Then
 
-            computerCodePath = "Support/subDetermineFileProperties/UseAviSynthCleanup"
-            Call subLogDebugInfo("[INFO] " & computerCodePath & ": Action Called", False)
+            strFunctionName = "Support/subDetermineFileProperties/UseAviSynthCleanup"
+            Call subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
 
             Try
 
@@ -473,7 +473,7 @@ Partial Public Class form_Encode360
 
             Catch ex As Exception
 
-                Call subLogDebugInfo("[ERROR] " & computerCodePath & ": " & ex.Message, True)
+                Call subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
 
             End Try
 
@@ -481,8 +481,8 @@ Partial Public Class form_Encode360
 
         If boolVideoStream Then
 
-            computerCodePath = "Support/subDetermineFileProperties/VideoStreamProcess"
-            Call subLogDebugInfo("[INFO] " & computerCodePath & ": Action Called", False)
+            strFunctionName = "Support/subDetermineFileProperties/VideoStreamProcess"
+            Call subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
 
             ' A width-to-height ratio of 1.5 or more counts as 16:9. Example: 720x480 gives
             ' exactly 1.5 and is 16:9, while 640x480 gives 1.33 and is 4:3.
@@ -497,7 +497,7 @@ Partial Public Class form_Encode360
             ' Rates below 5 are replaced with 29.97, which the encoding step later turns into
             ' 29970.
             If strVideoFPS < 5 Then
-                Call subLogDebugInfo("[WARNING] " & computerCodePath & ": FPS Below 5. Defaulting to 29.97", False)
+                Call subLogDebugInfo("[WARNING] " & strFunctionName & ": FPS Below 5. Defaulting to 29.97", False)
                 strVideoFPS = 29.97
             End If
 
@@ -527,8 +527,8 @@ Partial Public Class form_Encode360
 
         If boolAudioStream Then
 
-            computerCodePath = "Support/subDetermineFileProperties/AudioStreamProcess"
-            Call subLogDebugInfo("[INFO] " & computerCodePath & ": Action Called", False)
+            strFunctionName = "Support/subDetermineFileProperties/AudioStreamProcess"
+            Call subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
 
             label_AudioType.Text = strAudioType
             label_AudioHz.Text = intAudioHz
@@ -556,9 +556,9 @@ Partial Public Class form_Encode360
         '*********************************************************************
         'Local Variable Declarations
         '*********************************************************************
-        Dim computerCodePath As String = "Support/subDetermineOutputResolution"
+        Dim strFunctionName As String = "Support/subDetermineOutputResolution"
 
-        Call subLogDebugInfo("[INFO] " & computerCodePath & ": Event Raised", False)
+        Call subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         ' An item such as "1280x720 (720p)" is cut before the bracket. Either form must read
         ' width, lower-case "x", height; otherwise Split yields one part and the index 1 lookup
@@ -567,12 +567,12 @@ Partial Public Class form_Encode360
             Dim arrResolution As String() = comboBox_TVResolution.SelectedItem.ToString.Trim.Substring(0, comboBox_TVResolution.SelectedItem.ToString.IndexOf("(")).Split("x")
             intTVWidth = arrResolution(0)
             intTVHeight = arrResolution(1)
-            Call subLogDebugInfo("[INFO] " & computerCodePath & ": TV Resolution: " & arrResolution(0) & "x" & arrResolution(1), False)
+            Call subLogDebugInfo("[INFO] " & strFunctionName & ": TV Resolution: " & arrResolution(0) & "x" & arrResolution(1), False)
         Else
             Dim arrResolution As String() = comboBox_TVResolution.SelectedItem.ToString.Trim.Split("x")
             intTVWidth = arrResolution(0)
             intTVHeight = arrResolution(1)
-            Call subLogDebugInfo("[INFO] " & computerCodePath & ": TV Resolution: " & arrResolution(0) & "x" & arrResolution(1), False)
+            Call subLogDebugInfo("[INFO] " & strFunctionName & ": TV Resolution: " & arrResolution(0) & "x" & arrResolution(1), False)
         End If
 
         If comboBox_OutputSize.SelectedItem IsNot Nothing Or comboBox_TVResolution.SelectedItem IsNot Nothing Then
@@ -605,7 +605,7 @@ Partial Public Class form_Encode360
                     _dblVideoScale = intTVWidth / intVideoWidth
                 End If
 
-                Call subLogDebugInfo("[INFO] " & computerCodePath & ": VideoScale: " & dblResolutionFraction, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoScale: " & dblResolutionFraction, False)
 
                 Dim _intVideoWidthHalved As Integer
                 ' Halving before scaling and doubling afterwards keeps both output sides even.

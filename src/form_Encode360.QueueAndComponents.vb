@@ -10,9 +10,9 @@ Partial Public Class form_Encode360
     ''' there.
     ''' </summary>
     Private Sub subListViewAddFiles(ByVal arrFiles() As String)
-        Const strFuncName As String = "Support/subListViewAddFiles"
+        Const strFunctionName As String = "Support/subListViewAddFiles"
 
-        subLogDebugInfo("[INFO] " & strFuncName & ": Event Raised", False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         ' The extension is taken after the last dot, without the dot itself. For example,
         ' ".movie.avi".LastIndexOf(".") is 6, and "movie.avi".Substring(6) gives "avi", so entries
@@ -41,9 +41,9 @@ Partial Public Class form_Encode360
             If boolFileHasKnownExtension Then
                 ' Only add items that have a known extension
                 listView.Items.Add(strFile)
-                subLogDebugInfo("[INFO] " & strFuncName & ": Added: " & strFile, False)
+                subLogDebugInfo("[INFO] " & strFunctionName & ": Added: " & strFile, False)
             Else
-                subLogDebugInfo("[INFO] " & strFuncName & ": Ignored: " & strFile, False)
+                subLogDebugInfo("[INFO] " & strFunctionName & ": Ignored: " & strFile, False)
             End If
         Next
 
@@ -60,14 +60,14 @@ Partial Public Class form_Encode360
     ''' without waiting. AviSynth is optional, and if it is missing only its checkbox is disabled.
     ''' </summary>
     Private Sub subComponentCheck()
-        Const strFuncName As String = "Support/subComponentCheck"
+        Const strFunctionName As String = "Support/subComponentCheck"
 
-        subLogDebugInfo("[INFO] " & strFuncName & ": Event Raised", False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         Dim strWMEncoderCheck As String    ' Check for WM Encoder
         strWMEncoderCheck = CStr(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\" & _
                                 strRegistryArchitecturePath & "\Microsoft\Windows Media\Encoder", "Version", ""))
-        subLogDebugInfo("[INFO] " & strFuncName & ": WMEncoder RegCheckResult: " & strWMEncoderCheck, False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": WMEncoder RegCheckResult: " & strWMEncoderCheck, False)
         ' A missing key or a missing "Version" value both come back as empty, so either case leads
         ' to the prompt.
         If strWMEncoderCheck = "" Then
@@ -89,7 +89,7 @@ Partial Public Class form_Encode360
         Dim boolFFMpegCheck As Boolean          ' Check for FFMpeg.Exe
         boolFFMpegCheck = My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath _
                 & "\FFMpeg.Exe")
-        subLogDebugInfo("[INFO] " & strFuncName & ": FFMpeg FileCheckResult: " & CStr(CStr(boolFFMpegCheck)), False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": FFMpeg FileCheckResult: " & CStr(CStr(boolFFMpegCheck)), False)
         If Not boolFFMpegCheck Then
             ' If the file does not exist, then complain
             Select Case MsgBox("FFMpeg.Exe does not seem to be in the Encode360 application folder. " & _
@@ -110,7 +110,7 @@ Partial Public Class form_Encode360
         ' If the "pth" value is absent, only "\FFDShow.AX" is left to test.
         boolFFDShowCheck = My.Computer.FileSystem.FileExists(CStr(My.Computer.Registry.GetValue( _
            "HKEY_LOCAL_MACHINE\" & strRegistryArchitecturePath & "\GNU\ffdshow", "pth", "")) & "\FFDShow.AX")
-        subLogDebugInfo("[INFO] " & strFuncName & ": FFDShow FileCheckResult: " & CStr(CStr(boolFFDShowCheck)), False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": FFDShow FileCheckResult: " & CStr(CStr(boolFFDShowCheck)), False)
         If Not boolFFDShowCheck Then
             ' If the file does not exist, then complain
             Select Case MsgBox("FFDShow does not seem to be installed. This is a required component of " & _
@@ -133,7 +133,7 @@ Partial Public Class form_Encode360
         boolAviSynthCheck = My.Computer.FileSystem.FileExists(CStr(My.Computer.Registry.GetValue( _
            "HKEY_LOCAL_MACHINE\" & strRegistryArchitecturePath & "\AVISynth", "", "")) & _
            "\Plugins\DirectShowSource.dll")
-        subLogDebugInfo("[INFO] " & strFuncName & ": AviSynth FileCheckResult: " & CStr(CStr(boolAviSynthCheck)), False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": AviSynth FileCheckResult: " & CStr(CStr(boolAviSynthCheck)), False)
         If boolAviSynthCheck Then
             ' File exists
         Else
@@ -148,9 +148,9 @@ Partial Public Class form_Encode360
     ''' except /AUTO is dropped without notice.
     ''' </summary>
     Private Sub subParseCommandLine()
-        Const strFuncName As String = "Support/subParseCommandLine"
+        Const strFunctionName As String = "Support/subParseCommandLine"
 
-        subLogDebugInfo("[INFO] " & strFuncName & ": Event Raised", False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         Dim _
             arrCmdLineFiles() As String, _
@@ -164,7 +164,7 @@ Partial Public Class form_Encode360
 
             If strCmdLineArguments.Count > 0 Then
                 For i = 0 To strCmdLineArguments.Count - 1
-                    subLogDebugInfo("[INFO] " & strFuncName & ": Argument: " & strCmdLineArguments.Item(i).ToUpper, _
+                    subLogDebugInfo("[INFO] " & strFunctionName & ": Argument: " & strCmdLineArguments.Item(i).ToUpper, _
                             False)
                     ' Matching is done on the upper-cased text, so /auto and /Auto also count as
                     ' the switch.
@@ -196,7 +196,7 @@ Partial Public Class form_Encode360
                 If arrCmdLineFiles IsNot Nothing AndAlso arrCmdLineFiles.Length > 0 Then subListViewAddFiles(arrCmdLineFiles)
             End If
         Catch ex As Exception
-            subLogDebugInfo("[ERROR] " & strFuncName & ": " & ex.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
         End Try
     End Sub
 
@@ -206,41 +206,41 @@ Partial Public Class form_Encode360
     ''' as empty, and cleanup then deletes the run's value again.
     ''' </summary>
     Private Sub subEncodeRegistrySetup()
-        Const strFuncName As String = "Support/subEncodeRegistrySetup"
+        Const strFunctionName As String = "Support/subEncodeRegistrySetup"
 
-        subLogDebugInfo("[INFO] " & strFuncName & ": Event Raised", False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         ' These reads are outside the Try, so any error here reaches the caller.
         strFFDShowMP3PreserveKey = CStr( _
                 My.Computer.Registry.GetValue( _
                 "HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\GNU\ffdshow_audio", "mp3", ""))
-        subLogDebugInfo("[INFO] " & strFuncName & ": strFFDShowMP3PreserveKey: " & strFFDShowMP3PreserveKey, False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": strFFDShowMP3PreserveKey: " & strFFDShowMP3PreserveKey, False)
 
         strFFDShowIsSubtitlesPreserveKey = CStr( _
                 My.Computer.Registry.GetValue( _
                 "HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\GNU\ffdshow\default", _
                 "isSubtitles", ""))
-        subLogDebugInfo("[INFO] " & strFuncName & ": strFFDShowIsSubtitlesPreserveKey: " & _
+        subLogDebugInfo("[INFO] " & strFunctionName & ": strFFDShowIsSubtitlesPreserveKey: " & _
                 strFFDShowIsSubtitlesPreserveKey, False)
 
         strFFDShowSubAutoFlnmPreserveKey = CStr( _
                 My.Computer.Registry.GetValue( _
                 "HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\GNU\ffdshow\default", _
                 "subAutoFlnm", ""))
-        subLogDebugInfo("[INFO] " & strFuncName & ": strFFDShowSubAutoFlnmPreserveKey: " & _
+        subLogDebugInfo("[INFO] " & strFunctionName & ": strFFDShowSubAutoFlnmPreserveKey: " & _
                 strFFDShowSubAutoFlnmPreserveKey, False)
 
         strAC3FilterOutputMaskPreserveKey = CStr( _
                 My.Computer.Registry.GetValue( _
                 "HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\AC3Filter\preset\Default", "mask", ""))
-        subLogDebugInfo("[INFO] " & strFuncName & ": strAC3FilterOutputMaskPreserveKey: " & _
+        subLogDebugInfo("[INFO] " & strFunctionName & ": strAC3FilterOutputMaskPreserveKey: " & _
                 strAC3FilterOutputMaskPreserveKey, False)
 
         ' If one write fails, the writes after it are skipped. The error is logged, and the saved
         ' values remain ready for cleanup.
         Try
             ' Change Registry Keys accordingly for encode run
-            subLogDebugInfo("[INFO] " & strFuncName & ": Changing Keys...", False)
+            subLogDebugInfo("[INFO] " & strFunctionName & ": Changing Keys...", False)
             My.Computer.Registry.SetValue( _
                  "HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\GNU\ffdshow_audio", "mp3", "0", _
                  Microsoft.Win32.RegistryValueKind.DWord)
@@ -266,7 +266,7 @@ Partial Public Class form_Encode360
                      Microsoft.Win32.RegistryValueKind.DWord)
             End If
         Catch ex As Exception
-            subLogDebugInfo("[ERROR] " & strFuncName & ": " & ex.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
         End Try
     End Sub
 
@@ -275,9 +275,9 @@ Partial Public Class form_Encode360
     ''' Values that were saved as empty were missing before the run, so they are deleted again.
     ''' </summary>
     Private Sub subEncodeRegistryCleanup()
-        Const strFuncName As String = "Support/subEncodeRegistryCleanup"
+        Const strFunctionName As String = "Support/subEncodeRegistryCleanup"
 
-        subLogDebugInfo("[INFO] " & strFuncName & ": Event Raised", False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         Try
             ' Reset Registry to original values if necessary
@@ -306,7 +306,7 @@ Partial Public Class form_Encode360
             If strAC3FilterOutputMaskPreserveKey <> "" Then My.Computer.Registry.SetValue("HKEY_CURRENT_USER\" & strRegistryArchitecturePath & "\AC3Filter\preset\Default", "mask", strAC3FilterOutputMaskPreserveKey, Microsoft.Win32.RegistryValueKind.DWord) _
                  Else My.Computer.Registry.CurrentUser.OpenSubKey(strRegistryArchitecturePath & "\AC3Filter\preset\Default", True)?.DeleteValue("mask", False)
         Catch ex As Exception
-            subLogDebugInfo("[ERROR] " & strFuncName & ": " & ex.Message, True)
+            subLogDebugInfo("[ERROR] " & strFunctionName & ": " & ex.Message, True)
         End Try
     End Sub
 End Class

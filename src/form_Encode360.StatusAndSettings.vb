@@ -6,7 +6,7 @@ Partial Public Class form_Encode360
 
 #Region "Support Subroutines"
     Private Sub subReportPercentComplete()
-        Const msg_SOURCE As String = "Support/subReportPercentComplete"
+        Const strFunctionName As String = "Support/subReportPercentComplete"
 
         ' Only a running encoder is polled; in any other state the call does nothing and the
         ' window, label and tray text are left alone.
@@ -31,7 +31,7 @@ Partial Public Class form_Encode360
                         strStatusPercentComplete = ""
                     End If
                     strStatusPercentComplete = strStatusPercentComplete & "•"
-                    subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Status: " & strStatusPercentComplete, False)
+                    subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Status: " & strStatusPercentComplete, False)
                     toolStripLabel_Status.Text = "Encoding...  " & strStatusPercentComplete & " (" & strInputFileIndex & " of " & strInputFilesCount & ")"
                     Me.Text = strAppTitle & ": Encoding...  " & strStatusPercentComplete & " (" & strInputFileIndex & " of " & strInputFilesCount & ")"
                     ' NotifyIcon text longer than 63 characters throws ArgumentException; a longer
@@ -40,7 +40,7 @@ Partial Public Class form_Encode360
                 Else
                     ' We are encoding the Second Pass
                     intPercentComplete = CInt(intEstimatedDuration / intSourceDuration * 100)
-                    subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Percentage Complete: " & intPercentComplete & "%", False)
+                    subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Percentage Complete: " & intPercentComplete & "%", False)
                     toolStripLabel_Status.Text = "Encoding...  " & intPercentComplete.ToString() & "% Complete (" & strInputFileIndex & " of " & strInputFilesCount & ")"
                     Me.Text = strAppTitle & ": Encoding...  " & intPercentComplete.ToString() & "% Complete (" & strInputFileIndex & " of " & strInputFilesCount & ")"
                     notifyIcon.Text = strAppTitle & ": Encoding...  " & intPercentComplete.ToString() & "% Complete (" & strInputFileIndex & " of " & strInputFilesCount & ")"
@@ -49,7 +49,7 @@ Partial Public Class form_Encode360
                     If intPercentComplete <= 100 Then toolStripProgressBar.Value = intPercentComplete
                 End If
             Catch ex As Exception
-                subLogDebugInfo(LOG_ERROR & " " & msg_SOURCE & ": " & ex.Message, True)
+                subLogDebugInfo(LOG_ERROR & " " & strFunctionName & ": " & ex.Message, True)
             Finally
                 ' These run even when the status update throws, so the statistics objects are not
                 ' held until the next tick.
@@ -59,20 +59,20 @@ Partial Public Class form_Encode360
         End If
     End Sub
     Private Sub ToolStripMenuItem_SaveSettingsAsDefaults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_SaveSettingsAsDefaults.Click
-        Const msg_SOURCE As String = "Support/ToolStripMenuItem_SaveSettingsAsDefaults_Click"
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised", False)
+        Const strFunctionName As String = "Support/ToolStripMenuItem_SaveSettingsAsDefaults_Click"
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised", False)
 
         subSaveFormDefaults()
     End Sub
     Private Sub toolStripMenuItem_ShowDebugInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles toolStripMenuItem_ShowDebugInfo.Click
-        Const msg_SOURCE As String = "Support/toolStripMenuItem_ShowDebugInfo_Click"
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised", False)
+        Const strFunctionName As String = "Support/toolStripMenuItem_ShowDebugInfo_Click"
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised", False)
 
         form_DebugInfo.Show()
     End Sub
     Private Sub subEventEncoderStateChange(ByVal wmeEncoderState As WMEncoderLib.WMENC_ENCODER_STATE) Handles objWMEncoder.OnStateChange
-        Const msg_SOURCE As String = "Support/subEventEncoderStateChange"
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised: " & wmeEncoderState.ToString(), False)
+        Const strFunctionName As String = "Support/subEventEncoderStateChange"
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised: " & wmeEncoderState.ToString(), False)
 
         Dim strRunState As String = Nothing
         ' States not listed here leave strRunState as Nothing, which blanks the status label
@@ -118,7 +118,7 @@ Partial Public Class form_Encode360
                 boolStartNext = True
         End Select
 
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": strRunState: " & strRunState, False)
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": strRunState: " & strRunState, False)
         toolStripLabel_Status.Text = strRunState
         ' Only RUNNING shows "Stop Encoding"; paused and every other state offer "Start Encoding".
         Select Case wmeEncoderState
@@ -129,8 +129,8 @@ Partial Public Class form_Encode360
         End Select
     End Sub
     Private Sub subDetermineOSPlatform()
-        Const msg_SOURCE As String = "Support/subDetermineOSPlatform"
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised", False)
+        Const strFunctionName As String = "Support/subDetermineOSPlatform"
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised", False)
 
         ' The registry path changes only on a 64-bit system; otherwise it keeps its 32-bit default.
         Dim b64BitArchitecture As Boolean = Environment.Is64BitOperatingSystem
@@ -138,14 +138,14 @@ Partial Public Class form_Encode360
         If b64BitArchitecture Then
             bln64BitArchitecture = True
             strRegistryArchitecturePath = strRegistry64BitArchitecturePath
-            subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Platform: x64", False)
+            subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Platform: x64", False)
         Else
-            subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Platform: x86", False)
+            subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Platform: x86", False)
         End If
     End Sub
     Private Sub subLoadFormDefaults()
-        Const msg_SOURCE As String = "Support/subLoadFormDefaults"
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised", False)
+        Const strFunctionName As String = "Support/subLoadFormDefaults"
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised", False)
 
         ' A saved index must fit the combo's current items and a saved value must lie within the
         ' NumericUpDown's Minimum and Maximum, or these setters throw. Changing the item lists
@@ -169,8 +169,8 @@ Partial Public Class form_Encode360
     ''' next start can restore them.
     ''' </summary>
     Private Sub subSaveFormDefaults()
-        Const msg_SOURCE As String = "Support/subSaveFormDefaults"
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised", False)
+        Const strFunctionName As String = "Support/subSaveFormDefaults"
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised", False)
 
         My.Settings.VideoCodec = comboBox_VideoCodec.SelectedIndex
         My.Settings.VideoQuality = numericUpDown_VideoBitRateQuality.Value
@@ -188,8 +188,8 @@ Partial Public Class form_Encode360
         My.Settings.Save()
     End Sub
     Private Function funcBuildSupportedFormatsList()
-        Const msg_SOURCE As String = "Support/funcBuildSupportedFormatsList"
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": Event Raised", False)
+        Const strFunctionName As String = "Support/funcBuildSupportedFormatsList"
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised", False)
 
         Dim strSupportedFormatsList As String = Nothing
         ' Extension
@@ -199,7 +199,7 @@ Partial Public Class form_Encode360
             ' the result is "*.AVS;*.avs;*.AVI;*.avi;".
             strSupportedFormatsList = "*." & strExtension & ";*." & strExtension.ToLower() & ";" & strSupportedFormatsList
         Next
-        subLogDebugInfo(LOG_INFO & " " & msg_SOURCE & ": " & strSupportedFormatsList, False)
+        subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": " & strSupportedFormatsList, False)
         ' The return has no declared type, so it comes back as Object. Example: "Supported Video
         ' Files|*.AVS;*.avs;*.AVI;*.avi;|All Files|*.*" for an OpenFileDialog filter.
         Return "Supported Video Files|" & strSupportedFormatsList & "|All Files|*.*"

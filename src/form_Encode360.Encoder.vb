@@ -60,7 +60,7 @@ Partial Public Class form_Encode360
                 audienceObject.AudioCodec(0) = audCodecIndex
                 ' The bits-per-sample value comes from the form-level intAudioBPS, not from
                 ' structEncodeInfo.
-                audienceObject.SetAudioConfig(0, structEncodeInfo.strAudioChannels, structEncodeInfo.intAudioHz, structEncodeInfo.intAudioQuality, intAudioBPS)
+                audienceObject.SetAudioConfig(0, structEncodeInfo.intAudioChannels, structEncodeInfo.intAudioHz, structEncodeInfo.intAudioQuality, intAudioBPS)
             End If
             If boolVideoStream = True Then
                 vidCodecIndex = funcGetVideoCodecIndex(structEncodeInfo.strVideoCodec)
@@ -71,7 +71,7 @@ Partial Public Class form_Encode360
                 audienceObject.VideoHeight(0) = structEncodeInfo.intVideoHeight
                 ' CInt throws on a non-numeric frame rate. The catch then passes the error on, so
                 ' no profile with the video settings only partly applied is used.
-                audienceObject.VideoFPS(0) = CInt(structEncodeInfo.strVideoFPS)
+                audienceObject.VideoFPS(0) = CInt(structEncodeInfo.lngVideoFPS)
                 audienceObject.VideoBufferSize(0) = 5000
                 audienceObject.VideoCompressionQuality(0) = structEncodeInfo.intVideoQuality
                 audienceObject.VideoKeyFrameDistance(0) = 10000

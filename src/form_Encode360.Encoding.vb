@@ -18,18 +18,18 @@ Partial Public Class form_Encode360
         Dim asxInfo As New encodeInfo '[module_Globals]
         Dim strFunctionName As String = "Support/subEncodeProcessFiles"
 
-        Dim wmaOutputFormat As String
+        Dim strOutputCodec As String
 
         Call subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
 
         boolBatchComplete = False
         boolStopButtonPressed = False
-        strInputFilesCount = listView.Items.Count
+        intInputFilesCount = listView.Items.Count
 
         For Each item As ListViewItem In listView.Items
 
             strInputFileName = item.Text
-            strInputFileIndex = item.Index + 1
+            intInputFileIndex = item.Index + 1
 
             ' The output goes next to the source with the extension replaced by ".WMV". Example:
             ' C:\Video\clip.avi becomes C:\Video\clip.WMV.
@@ -59,16 +59,16 @@ Partial Public Class form_Encode360
                             strVideoFPS = strVideoFPS & "0"
                     End Select
 
-                    wmaOutputFormat = Nothing
+                    strOutputCodec = Nothing
 
                     ' An index outside 0 to 2 leaves the codec as Nothing.
                     Select Case comboBox_VideoCodec.SelectedIndex
                         Case 0
-                            wmaOutputFormat = "WMV8"
+                            strOutputCodec = "WMV8"
                         Case 1
-                            wmaOutputFormat = "WMV9"
+                            strOutputCodec = "WMV9"
                         Case 2
-                            wmaOutputFormat = "WVC1"
+                            strOutputCodec = "WVC1"
                     End Select
 
 
@@ -77,7 +77,7 @@ Partial Public Class form_Encode360
                     intVideoBitRateQuality = numericUpDown_VideoBitRateQuality.Value()
                     wmeEncParams.wmeVideoBitRateMode = wmeVideoBitRateMode
                     wmeEncParams.intVideoQuality = intVideoBitRateQuality
-                    wmeEncParams.strVideoFPS = CLng(strVideoFPS)
+                    wmeEncParams.lngVideoFPS = CLng(strVideoFPS)
                     If checkBox_AutoScale.Checked Then
                         wmeEncParams.intVideoHeight = intOutputVideoHeight
                         wmeEncParams.intVideoWidth = intOutputVideoWidth
@@ -85,7 +85,7 @@ Partial Public Class form_Encode360
                         wmeEncParams.intVideoHeight = intVideoHeight
                         wmeEncParams.intVideoWidth = intVideoWidth
                     End If
-                    wmeEncParams.strVideoCodec = wmaOutputFormat
+                    wmeEncParams.strVideoCodec = strOutputCodec
 
                 End If
 
@@ -93,7 +93,7 @@ Partial Public Class form_Encode360
 
                     wmeAudioBitRateMode = WMEncoderLib.WMENC_PROFILE_VBR_MODE.WMENC_PVM_UNCONSTRAINED
 
-                    wmaOutputFormat = Nothing
+                    strOutputCodec = Nothing
 
                     ' Downmixing forces stereo, whatever FFmpeg reported.
                     If checkBox_AudioDownMix.Checked = True Then
@@ -105,22 +105,22 @@ Partial Public Class form_Encode360
                     ' WMASTD. Anything else throws, which fails only this file.
                     Select Case strAudioChannels
                         Case "1", "1.1", "MONO" 'Mono
-                            wmaOutputFormat = "WMASTD"
+                            strOutputCodec = "WMASTD"
                             strAudioChannels = 1
                         Case "2", "2.1", "STEREO" 'Stereo
-                            wmaOutputFormat = "WMASTD"
+                            strOutputCodec = "WMASTD"
                             strAudioChannels = 2
                         Case "3.1", "4"
-                            wmaOutputFormat = "WMAPRO"
+                            strOutputCodec = "WMAPRO"
                             strAudioChannels = 4
                         Case "4:1", "5"
-                            wmaOutputFormat = "WMAPRO"
+                            strOutputCodec = "WMAPRO"
                             strAudioChannels = 5
                         Case "5:1", "6"
-                            wmaOutputFormat = "WMAPRO"
+                            strOutputCodec = "WMAPRO"
                             strAudioChannels = 6
                         Case "6:1", "7"
-                            wmaOutputFormat = "WMAPRO"
+                            strOutputCodec = "WMAPRO"
                             strAudioChannels = 7
                         Case Else
                             Throw New System.Exception("Unrecognised Audio Format: " & strAudioChannels & ". Please let the developers know!")
@@ -141,15 +141,15 @@ Partial Public Class form_Encode360
                     wmeEncParams.intAudioHz = intAudioHz
                     intAudioBitRateQuality = numericUpDown_AudioBitRateQuality.Value()
                     wmeEncParams.intAudioQuality = intAudioBitRateQuality
-                    wmeEncParams.strAudioChannels = strAudioChannels
-                    wmeEncParams.strAudioCodec = wmaOutputFormat
+                    wmeEncParams.intAudioChannels = strAudioChannels
+                    wmeEncParams.strAudioCodec = strOutputCodec
 
                 End If
 
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoBitRate: " & wmeEncParams.intVideoBitRate.ToString(), False)
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoBitRateMode: " & wmeEncParams.wmeVideoBitRateMode, False)
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoQuality: " & wmeEncParams.intVideoQuality, False)
-                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoFPS: " & wmeEncParams.strVideoFPS, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoFPS: " & wmeEncParams.lngVideoFPS, False)
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoHeight: " & wmeEncParams.intVideoHeight, False)
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoWidth: " & wmeEncParams.intVideoWidth, False)
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": VideoCodec: " & wmeEncParams.strVideoCodec, False)
@@ -158,7 +158,7 @@ Partial Public Class form_Encode360
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioBPS: " & wmeEncParams.intAudioBPS, False)
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioHz: " & wmeEncParams.intAudioHz, False)
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioQuality: " & wmeEncParams.intAudioQuality, False)
-                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioChannels: " & wmeEncParams.strAudioChannels, False)
+                Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioChannels: " & wmeEncParams.intAudioChannels, False)
                 Call subLogDebugInfo("[INFO] " & strFunctionName & ": AudioCodec: " & wmeEncParams.strAudioCodec, False)
 
                 asxInfo.source = strInputFileName
@@ -279,12 +279,12 @@ Partial Public Class form_Encode360
 
             Try
 
-                Dim _AVSI As String
+                Dim strExtension As String
 
-                _AVSI = My.Computer.FileSystem.GetFileInfo(file).Extension
+                strExtension = My.Computer.FileSystem.GetFileInfo(file).Extension
 
                 ' Extension keeps its leading dot and the name's case, so both are evened out here.
-                Select Case _AVSI.ToUpper
+                Select Case strExtension.ToUpper
                     Case ".AVS"
                         strAviSynthFile = file
                     Case Else
@@ -292,12 +292,12 @@ Partial Public Class form_Encode360
                         ' it is written relative to the current directory. It is deleted again
                         ' once FFmpeg has run.
                         strAviSynthFile = IO.Path.GetFileNameWithoutExtension(file) & ".AVS"
-                        Dim writerAve As IO.TextWriter = My.Computer.FileSystem.OpenTextFileWriter(strAviSynthFile, False)
+                        Dim writerAvs As IO.TextWriter = My.Computer.FileSystem.OpenTextFileWriter(strAviSynthFile, False)
                         ' The script only opens the source through DirectShowSource, so FFmpeg
                         ' reads the file by way of AviSynth.
-                        writerAve.WriteLine("directshowsource(""" & file & """)")
-                        writerAve.Close()
-                        writerAve = Nothing
+                        writerAvs.WriteLine("directshowsource(""" & file & """)")
+                        writerAvs.Close()
+                        writerAvs = Nothing
                 End Select
 
             Catch ex As Exception

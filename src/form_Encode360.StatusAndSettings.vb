@@ -32,18 +32,18 @@ Partial Public Class form_Encode360
                     End If
                     strStatusPercentComplete = strStatusPercentComplete & "•"
                     subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Status: " & strStatusPercentComplete, False)
-                    toolStripLabel_Status.Text = "Encoding...  " & strStatusPercentComplete & " (" & strInputFileIndex & " of " & strInputFilesCount & ")"
-                    Me.Text = strAppTitle & ": Encoding...  " & strStatusPercentComplete & " (" & strInputFileIndex & " of " & strInputFilesCount & ")"
+                    toolStripLabel_Status.Text = "Encoding...  " & strStatusPercentComplete & " (" & intInputFileIndex & " of " & intInputFilesCount & ")"
+                    Me.Text = strAppTitle & ": Encoding...  " & strStatusPercentComplete & " (" & intInputFileIndex & " of " & intInputFilesCount & ")"
                     ' NotifyIcon text longer than 63 characters throws ArgumentException; a longer
                     ' title or file count would land in the Catch below and be logged.
-                    notifyIcon.Text = strAppTitle & ": Encoding...  " & strStatusPercentComplete & " (" & strInputFileIndex & " of " & strInputFilesCount & ")"
+                    notifyIcon.Text = strAppTitle & ": Encoding...  " & strStatusPercentComplete & " (" & intInputFileIndex & " of " & intInputFilesCount & ")"
                 Else
                     ' We are encoding the Second Pass
                     intPercentComplete = CInt(intEstimatedDuration / intSourceDuration * 100)
                     subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Percentage Complete: " & intPercentComplete & "%", False)
-                    toolStripLabel_Status.Text = "Encoding...  " & intPercentComplete.ToString() & "% Complete (" & strInputFileIndex & " of " & strInputFilesCount & ")"
-                    Me.Text = strAppTitle & ": Encoding...  " & intPercentComplete.ToString() & "% Complete (" & strInputFileIndex & " of " & strInputFilesCount & ")"
-                    notifyIcon.Text = strAppTitle & ": Encoding...  " & intPercentComplete.ToString() & "% Complete (" & strInputFileIndex & " of " & strInputFilesCount & ")"
+                    toolStripLabel_Status.Text = "Encoding...  " & intPercentComplete.ToString() & "% Complete (" & intInputFileIndex & " of " & intInputFilesCount & ")"
+                    Me.Text = strAppTitle & ": Encoding...  " & intPercentComplete.ToString() & "% Complete (" & intInputFileIndex & " of " & intInputFilesCount & ")"
+                    notifyIcon.Text = strAppTitle & ": Encoding...  " & intPercentComplete.ToString() & "% Complete (" & intInputFileIndex & " of " & intInputFilesCount & ")"
                     ' Values above 100 are shown in the text but leave the bar where it was, so
                     ' the bar is never set past 100.
                     If intPercentComplete <= 100 Then toolStripProgressBar.Value = intPercentComplete

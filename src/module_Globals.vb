@@ -85,11 +85,10 @@ Module module_Globals
     Public boolAppStart As Boolean = True
     Public boolLogErrors As Boolean
     ''' <summary>
-    ''' Both are Integers despite their prefix. They fill the "(index of count)" part of the status
-    ''' text.
+    ''' They fill the "(index of count)" part of the status text.
     ''' </summary>
-    Public strInputFileIndex As Integer = Nothing
-    Public strInputFilesCount As Integer = Nothing
+    Public intInputFileIndex As Integer = Nothing
+    Public intInputFilesCount As Integer = Nothing
     Public strInputFileName As String = Nothing
     Public strOutputFileName As String = Nothing
     Public boolStartNext As Boolean = True
@@ -136,14 +135,13 @@ Module module_Globals
 
 #Region "Profile Information Structure"
     ''' <summary>
-    ''' Output profile settings. The types are as declared here, so strVideoFPS is Long and
-    ''' strAudioChannels is Integer.
+    ''' Output profile settings.
     ''' </summary>
     Public Structure profileInfo
         Dim intVideoBitRate As Integer
         Dim wmeVideoBitRateMode As WMEncoderLib.WMENC_PROFILE_VBR_MODE
         Dim intVideoQuality As Integer
-        Dim strVideoFPS As Long
+        Dim lngVideoFPS As Long
         Dim intVideoHeight As Integer
         Dim intVideoWidth As Integer
         Dim strVideoCodec As String
@@ -152,7 +150,7 @@ Module module_Globals
         Dim intAudioBPS As Integer
         Dim intAudioHz As Integer
         Dim intAudioQuality As Integer
-        Dim strAudioChannels As Integer
+        Dim intAudioChannels As Integer
         Dim strAudioCodec As String
     End Structure
 #End Region

@@ -453,14 +453,13 @@ Partial Public Class form_Encode360
     End Sub
 
     ''' <summary>
-    ''' The parameter is untyped, so it is passed as Object. Any name not listed falls back to the
-    ''' WMASTD FourCC.
+    ''' Any name not listed falls back to the WMASTD FourCC.
     ''' </summary>
-    Private Function funcGetAudioCodecIndex(ByVal strAudioCodec) As Object
+    Private Function funcGetAudioCodecIndex(ByVal strAudioCodec As String) As Integer
         ' SET AUDIO CODEC
         Const strFunctionName As String = "Support/funcGetAudioCodecIndex"
         subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
-        Dim audCodecFourCC As Object
+        Dim audCodecFourCC As Integer
         Select Case strAudioCodec
             Case WMASTD
                 audCodecFourCC = WMASTD_FOURCC
@@ -477,17 +476,17 @@ Partial Public Class form_Encode360
         End Select
         ' Looks up the index in the form-level wmeProfile, even when called while the local
         ' profile in funcEncodeFile is in use.
-        Return wmeProfile.GetCodecIndexFromFourCC(WMENC_SOURCE_TYPE.WMENC_AUDIO, CInt(audCodecFourCC))
+        Return wmeProfile.GetCodecIndexFromFourCC(WMENC_SOURCE_TYPE.WMENC_AUDIO, audCodecFourCC)
     End Function
 
     ''' <summary>
     ''' Any name not listed falls back to the WMV9 FourCC.
     ''' </summary>
-    Private Function funcGetVideoCodecIndex(ByVal strVideoCodec) As Object
+    Private Function funcGetVideoCodecIndex(ByVal strVideoCodec As String) As Integer
         ' SET VIDEO CODEC
         Const strFunctionName As String = "Support/funcGetVideoCodecIndex"
         subLogDebugInfo("[INFO] " & strFunctionName & ": Event Raised", False)
-        Dim vidCodecFourCC As Object
+        Dim vidCodecFourCC As Integer
         Select Case strVideoCodec
             Case WMV7
                 vidCodecFourCC = WMV7_FOURCC
@@ -506,7 +505,7 @@ Partial Public Class form_Encode360
             Case Else
                 vidCodecFourCC = WMV9_FOURCC
         End Select
-        Return wmeProfile.GetCodecIndexFromFourCC(WMENC_SOURCE_TYPE.WMENC_VIDEO, CInt(vidCodecFourCC))
+        Return wmeProfile.GetCodecIndexFromFourCC(WMENC_SOURCE_TYPE.WMENC_VIDEO, vidCodecFourCC)
     End Function
 
 #End Region

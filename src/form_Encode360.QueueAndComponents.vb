@@ -26,7 +26,7 @@ Partial Public Class form_Encode360
         ' Get through array of files
         For Each strFile In arrFiles
             ' Get the Extension from the string provided
-            strFileExtensionFromString = strFile.Substring(("." & strFile).LastIndexOf(".")).ToString
+            strFileExtensionFromString = strFile.Substring(("." & strFile).LastIndexOf("."))
 
             ' Init Extension check to False
             boolFileHasKnownExtension = False
@@ -89,7 +89,7 @@ Partial Public Class form_Encode360
         Dim boolFFMpegCheck As Boolean          ' Check for FFMpeg.Exe
         boolFFMpegCheck = My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath _
                 & "\FFMpeg.Exe")
-        subLogDebugInfo("[INFO] " & strFunctionName & ": FFMpeg FileCheckResult: " & CStr(CStr(boolFFMpegCheck)), False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": FFMpeg FileCheckResult: " & CStr(boolFFMpegCheck), False)
         If Not boolFFMpegCheck Then
             ' If the file does not exist, then complain
             Select Case MsgBox("FFMpeg.Exe does not seem to be in the Encode360 application folder. " & _
@@ -110,7 +110,7 @@ Partial Public Class form_Encode360
         ' If the "pth" value is absent, only "\FFDShow.AX" is left to test.
         boolFFDShowCheck = My.Computer.FileSystem.FileExists(CStr(My.Computer.Registry.GetValue( _
            "HKEY_LOCAL_MACHINE\" & strRegistryArchitecturePath & "\GNU\ffdshow", "pth", "")) & "\FFDShow.AX")
-        subLogDebugInfo("[INFO] " & strFunctionName & ": FFDShow FileCheckResult: " & CStr(CStr(boolFFDShowCheck)), False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": FFDShow FileCheckResult: " & CStr(boolFFDShowCheck), False)
         If Not boolFFDShowCheck Then
             ' If the file does not exist, then complain
             Select Case MsgBox("FFDShow does not seem to be installed. This is a required component of " & _
@@ -133,7 +133,7 @@ Partial Public Class form_Encode360
         boolAviSynthCheck = My.Computer.FileSystem.FileExists(CStr(My.Computer.Registry.GetValue( _
            "HKEY_LOCAL_MACHINE\" & strRegistryArchitecturePath & "\AVISynth", "", "")) & _
            "\Plugins\DirectShowSource.dll")
-        subLogDebugInfo("[INFO] " & strFunctionName & ": AviSynth FileCheckResult: " & CStr(CStr(boolAviSynthCheck)), False)
+        subLogDebugInfo("[INFO] " & strFunctionName & ": AviSynth FileCheckResult: " & CStr(boolAviSynthCheck), False)
         If boolAviSynthCheck Then
             ' File exists
         Else

@@ -133,9 +133,7 @@ Partial Public Class form_Encode360
         subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised", False)
 
         ' The registry path changes only on a 64-bit system; otherwise it keeps its 32-bit default.
-        Dim b64BitArchitecture As Boolean = Environment.Is64BitOperatingSystem
-
-        If b64BitArchitecture Then
+        If Environment.Is64BitOperatingSystem Then
             bln64BitArchitecture = True
             strRegistryArchitecturePath = strRegistry64BitArchitecturePath
             subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Platform: x64", False)
@@ -187,7 +185,7 @@ Partial Public Class form_Encode360
         My.Settings.EncodeSubtitles = checkBox_EncodeSubtitles.Checked
         My.Settings.Save()
     End Sub
-    Private Function funcBuildSupportedFormatsList()
+    Private Function funcBuildSupportedFormatsList() As String
         Const strFunctionName As String = "Support/funcBuildSupportedFormatsList"
         subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": Event Raised", False)
 
@@ -200,8 +198,8 @@ Partial Public Class form_Encode360
             strSupportedFormatsList = "*." & strExtension & ";*." & strExtension.ToLower() & ";" & strSupportedFormatsList
         Next
         subLogDebugInfo(LOG_INFO & " " & strFunctionName & ": " & strSupportedFormatsList, False)
-        ' The return has no declared type, so it comes back as Object. Example: "Supported Video
-        ' Files|*.AVS;*.avs;*.AVI;*.avi;|All Files|*.*" for an OpenFileDialog filter.
+        ' Example: "Supported Video Files|*.AVS;*.avs;*.AVI;*.avi;|All Files|*.*" for an
+        ' OpenFileDialog filter.
         Return "Supported Video Files|" & strSupportedFormatsList & "|All Files|*.*"
     End Function
     ''' <summary>

@@ -30,10 +30,7 @@ Module module_Globals
     ''' </summary>
     Public Const strRegistry32BitArchitecturePath As String = "Software"
     Public Const strRegistry64BitArchitecturePath As String = "Software\WOW6432Node"
-    ''' <summary>
-    ''' This has no As clause, so it is declared as Object.
-    ''' </summary>
-    Public strRegistryArchitecturePath = strRegistry32BitArchitecturePath
+    Public strRegistryArchitecturePath As String = strRegistry32BitArchitecturePath
     Public bln64BitArchitecture As Boolean = False
     Public intTVWidth As Integer = 0
     Public intTVHeight As Integer = 0

@@ -32,18 +32,17 @@ Partial Public Class form_Encode360
             wmeProfile.ProfileName = "Encode360Profile"
             If boolAudioStream = True And boolVideoStream = True Then
                 subLogDebugInfo(vbTab & "AudioAndVideoStreamsDetected", False)
-                ' Content type 17 is the audio flag (1) plus the video flag (16). funcEncodeFile
-                ' switches on exactly these three values.
-                wmeProfile.ContentType = 17
+                ' funcEncodeFile switches on exactly these three content types.
+                wmeProfile.ContentType = WMENC_CONTENT_ONE_AUDIO_ONE_VIDEO
                 wmeProfile.VBRMode(WMENC_SOURCE_TYPE.WMENC_AUDIO, 0) = structEncodeInfo.wmeAudioBitRateMode
                 wmeProfile.VBRMode(WMENC_SOURCE_TYPE.WMENC_VIDEO, 0) = structEncodeInfo.wmeVideoBitRateMode
             ElseIf boolAudioStream = True Then
                 subLogDebugInfo(vbTab & "AudioStreamOnlyDetected", False)
-                wmeProfile.ContentType = 1
+                wmeProfile.ContentType = WMENC_CONTENT_ONE_AUDIO
                 wmeProfile.VBRMode(WMENC_SOURCE_TYPE.WMENC_AUDIO, 0) = structEncodeInfo.wmeAudioBitRateMode
             ElseIf boolVideoStream = True Then
                 subLogDebugInfo(vbTab & "VideoStreamOnlyDetected", False)
-                wmeProfile.ContentType = 16
+                wmeProfile.ContentType = WMENC_CONTENT_ONE_VIDEO
                 wmeProfile.VBRMode(WMENC_SOURCE_TYPE.WMENC_VIDEO, 0) = structEncodeInfo.wmeVideoBitRateMode
             Else
                 ' With neither stream present, the catch below passes the error on, and the file
@@ -183,16 +182,16 @@ Partial Public Class form_Encode360
         strFunctionName = "Encode/funcEncodeFile/InitAudioVideoSource"
         subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
-            ' Only the sources for the profile's content type are created. For type 1
-            ' wmeVideoSource stays Nothing; for type 16 wmeSource stays Nothing.
+            ' Only the sources for the profile's content type are created. For audio only
+            ' wmeVideoSource stays Nothing; for video only wmeSource stays Nothing.
             Select Case intProfileContentType
-                Case 1
+                Case WMENC_CONTENT_ONE_AUDIO
                     wmeSource = wmeSourceGroup.AddSource(WMENC_SOURCE_TYPE.WMENC_AUDIO)
                     wmeSource.SetInput(structEncodeInfo.source, "", "")
-                Case 16
+                Case WMENC_CONTENT_ONE_VIDEO
                     wmeVideoSource = wmeSourceGroup.AddSource(WMENC_SOURCE_TYPE.WMENC_VIDEO)
                     wmeVideoSource.SetInput(structEncodeInfo.source, "", "")
-                Case 17
+                Case WMENC_CONTENT_ONE_AUDIO_ONE_VIDEO
                     wmeSource = wmeSourceGroup.AddSource(WMENC_SOURCE_TYPE.WMENC_AUDIO)
                     wmeSource.SetInput(structEncodeInfo.source, "", "")
                     wmeVideoSource = wmeSourceGroup.AddSource(WMENC_SOURCE_TYPE.WMENC_VIDEO)
@@ -242,9 +241,9 @@ Partial Public Class form_Encode360
         subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             Select Case intProfileContentType
-                ' Only content types 16 and 17 have a video source. Touching wmeVideoSource for
-                ' type 1 would throw.
-                Case 16, 17
+                ' Only the content types with video have a video source. Touching wmeVideoSource
+                ' for audio only would throw.
+                Case WMENC_CONTENT_ONE_VIDEO, WMENC_CONTENT_ONE_AUDIO_ONE_VIDEO
                     If structEncodeInfo.crop = True Then
                         wmeVideoSource.CroppingBottomMargin = structEncodeInfo.cropBottom
                         wmeVideoSource.CroppingTopMargin = structEncodeInfo.cropTop
@@ -263,7 +262,7 @@ Partial Public Class form_Encode360
         subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             Select Case intProfileContentType
-                Case 16, 17
+                Case WMENC_CONTENT_ONE_VIDEO, WMENC_CONTENT_ONE_AUDIO_ONE_VIDEO
                     wmeVideoSource.Optimization = structEncodeInfo.preProc
             End Select
         Catch exceptionError As Exception
@@ -277,7 +276,7 @@ Partial Public Class form_Encode360
         subLogDebugInfo("[INFO] " & strFunctionName & ": Action Called", False)
         Try
             Select Case intProfileContentType
-                Case 1
+                Case WMENC_CONTENT_ONE_AUDIO
                     If structEncodeInfo.twoPass = False Then
                         wmeSource.PreProcessPass() = 0
                         boolTwoPassEncoding = False
@@ -288,7 +287,7 @@ Partial Public Class form_Encode360
                         ' unchanged.
                         intPassNumber = 1
                     End If
-                Case 16
+                Case WMENC_CONTENT_ONE_VIDEO
                     If structEncodeInfo.twoPass = False Then
                         wmeVideoSource.PreProcessPass() = 0
                         boolTwoPassEncoding = False
@@ -297,7 +296,7 @@ Partial Public Class form_Encode360
                         boolTwoPassEncoding = True
                         intPassNumber = 1
                     End If
-                Case 17
+                Case WMENC_CONTENT_ONE_AUDIO_ONE_VIDEO
                     If structEncodeInfo.twoPass = False Then
                         wmeSource.PreProcessPass() = 0
                         wmeVideoSource.PreProcessPass() = 0

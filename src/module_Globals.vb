@@ -152,7 +152,7 @@ Module module_Globals
     End Structure
 #End Region
 
-#Region "Screen Resolutions"
+#Region "Content Types"
     Public Const WMENC_CONTENT_ONE_AUDIO As Integer = &H1
     Public Const WMENC_CONTENT_ONE_VIDEO As Integer = &H10
     ''' <summary>

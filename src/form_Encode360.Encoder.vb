@@ -3,10 +3,6 @@ Imports WMEncoderLib
 Partial Public Class form_Encode360
     Inherits System.Windows.Forms.Form
 
-#Region "Global Declaractions"
-
-#End Region
-
 #Region "Encoding Functions/Subs"
 
     ''' <summary>

@@ -97,10 +97,7 @@ Module module_Globals
     ''' pass for progress display.
     ''' </summary>
     Public intPassNumber As Integer
-    ''' <summary>
-    ''' Declared as String and holds status text.
-    ''' </summary>
-    Public boolCurrentFileStatus As String = "Encoded"
+    Public strCurrentFileStatus As String = "Encoded"
     ''' <summary>
     ''' When True, the stopped event also disables the progress timer.
     ''' </summary>

@@ -64,8 +64,8 @@ Partial Public Class form_Encode360
                 audienceObject.VideoCodec(0) = vidCodecIndex
                 audienceObject.VideoWidth(0) = structEncodeInfo.intVideoWidth
                 audienceObject.VideoHeight(0) = structEncodeInfo.intVideoHeight
-                ' CInt throws on a non-numeric frame rate. The catch then passes the error on, so
-                ' no profile with the video settings only partly applied is used.
+                ' CInt throws on a frame rate beyond the Integer range. The catch then passes the
+                ' error on, so no profile with the video settings only partly applied is used.
                 audienceObject.VideoFPS(0) = CInt(structEncodeInfo.lngVideoFPS)
                 audienceObject.VideoBufferSize(0) = 5000
                 audienceObject.VideoCompressionQuality(0) = structEncodeInfo.intVideoQuality

@@ -73,8 +73,8 @@ Partial Public Class form_Encode360
         If strWMEncoderCheck = "" Then
             ' If the key's version data is empty, then obviously there is not much of a key, so complain
             Select Case MsgBox("Windows Media Encoder does not seem to be installed. This is a required component of " & _
-                         strAppTitle & "." & vbCrLf & "Do you want to download it now?", CType(MsgBoxStyle.Question + _
-                         MsgBoxStyle.OkCancel, MsgBoxStyle), strAppTitle)
+                         strAppTitle & "." & vbCrLf & "Do you want to download it now?", MsgBoxStyle.Question + _
+                         MsgBoxStyle.OkCancel, strAppTitle)
                 Case MsgBoxResult.Ok
                     Process.Start("xdg-open", strWMEDownloadURL)
                     Exit Select
@@ -94,8 +94,8 @@ Partial Public Class form_Encode360
             ' If the file does not exist, then complain
             Select Case MsgBox("FFMpeg.Exe does not seem to be in the Encode360 application folder. " & _
                          "This is a required component of " & strAppTitle & "." & vbCrLf & _
-                         "Do you want to download it now?", CType(MsgBoxStyle.Question + _
-                         MsgBoxStyle.OkCancel, MsgBoxStyle), strAppTitle)
+                         "Do you want to download it now?", MsgBoxStyle.Question + _
+                         MsgBoxStyle.OkCancel, strAppTitle)
                 Case MsgBoxResult.Ok
                     Process.Start("xdg-open", strFFMpegDownloadURL)
                     Exit Select
@@ -114,8 +114,8 @@ Partial Public Class form_Encode360
         If Not boolFFDShowCheck Then
             ' If the file does not exist, then complain
             Select Case MsgBox("FFDShow does not seem to be installed. This is a required component of " & _
-                         strAppTitle & "." & vbCrLf & "Do you want to download it now?", CType(MsgBoxStyle.Question + _
-                         MsgBoxStyle.OkCancel, MsgBoxStyle), strAppTitle)
+                         strAppTitle & "." & vbCrLf & "Do you want to download it now?", MsgBoxStyle.Question + _
+                         MsgBoxStyle.OkCancel, strAppTitle)
                 Case MsgBoxResult.Ok
                     Process.Start("xdg-open", strFFDShowDownloadURL)
                     Exit Select

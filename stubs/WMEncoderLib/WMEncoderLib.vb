@@ -77,16 +77,35 @@ Namespace WMEncoderLib
             m_EncodedMicroseconds = 0
         End Sub
 
-        ''' <summary>Measures each source of the active group, so its Duration (ms) can be read.</summary>
+        ''' <summary>
+        ''' Measures each source of the active group, so its Duration (ms) can be read: the container's
+        ''' duration, or where it gives none (an elementary stream), the latest end of its packets.
+        ''' </summary>
         Public Sub PrepareToEncode(ByVal bPrepare As Boolean)
             For Each source As IWMEncSource In ActiveGroup().Sources
-                Dim probe As Process = Process.Start(New ProcessStartInfo("ffprobe", "-v error -show_entries format=duration -of default=nw=1:nk=1 """ & source.Input & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                 Dim seconds As Double
-                Double.TryParse(probe.StandardOutput.ReadToEnd().Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, seconds)
-                probe.WaitForExit()
+                If Not Double.TryParse(Probe("format=duration", source.Input), NumberStyles.Float, CultureInfo.InvariantCulture, seconds) Then
+                    For Each packet As String In Probe("packet=pts_time,dts_time,duration_time", source.Input).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+                        ' pts_time, dts_time, duration_time; an elementary stream's packets may carry only a dts.
+                        Dim fields As String() = packet.Trim().Split(","c)
+                        Dim start, length As Double
+                        If Double.TryParse(fields(0), NumberStyles.Float, CultureInfo.InvariantCulture, start) OrElse Double.TryParse(fields(1), NumberStyles.Float, CultureInfo.InvariantCulture, start) Then
+                            Double.TryParse(fields(2), NumberStyles.Float, CultureInfo.InvariantCulture, length)
+                            seconds = Math.Max(seconds, start + length)
+                        End If
+                    Next
+                End If
                 source.m_Duration = CLng(seconds * 1000)
             Next
         End Sub
+
+        ''' <summary>What ffprobe prints of the given entries of a file, as comma-separated values.</summary>
+        Private Shared Function Probe(ByVal entries As String, ByVal input As String) As String
+            Using ffprobe As Process = Process.Start(New ProcessStartInfo("ffprobe", "-v error -show_entries " & entries & " -of csv=p=0 """ & input & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Probe = ffprobe.StandardOutput.ReadToEnd().Trim()
+                ffprobe.WaitForExit()
+            End Using
+        End Function
 
         Public Sub Start()
             Dim group As IWMEncSourceGroup = ActiveGroup()
